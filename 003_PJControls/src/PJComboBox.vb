@@ -1,0 +1,230 @@
+Imports System.Drawing.Drawing2D
+Imports System.Windows.Forms
+Imports System.Drawing
+Imports System
+
+''' <summary>
+''' ComboBox that draws a coloured border, a tinted button area and a rounded shadow on its parent
+''' after the native paint.
+''' </summary>
+Public Class PJComboBox
+    Inherits System.Windows.Forms.ComboBox
+
+
+    Private Const WM_PAINT As Integer = &HF
+
+    'Vykresleni okraje
+    Dim buttonWidth As Integer = SystemInformation.HorizontalScrollBarArrowWidth
+
+    'Vykresleni okraje
+    Dim _borderColor As Color = Color.Navy
+    Dim _buttonColor As Color = Color.CornflowerBlue
+    Public Property NewBorderColor As Color
+        Get
+            Return _borderColor
+        End Get
+        Set(value As Color)
+            _borderColor = value
+            Me.Invalidate()
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Invalidate leads to a WM_PAINT, where WndProc draws the tint in the new colour.
+    ''' </summary>
+    Public Property NewButtonColor As Color
+        Get
+            Return _buttonColor
+        End Get
+        Set(value As Color)
+            _buttonColor = value
+            Me.Invalidate()
+        End Set
+    End Property
+    'Radius
+    'Pocet kulatosti
+    Dim _radius As Integer = 5
+
+    Public Property Radius() As Integer
+        Get
+            Return _radius
+        End Get
+        Set(value As Integer)
+            _radius = value
+            Me.Refresh()
+        End Set
+    End Property
+    'Stin
+    Dim _shadow As Boolean = True
+    Dim _startShadow As Integer = 3
+    Dim _endShadow As Integer = 2
+    Dim _topShadow As Integer = 3
+    Dim _bottomShadow As Integer = 2
+
+    Public Property Shadow() As Boolean
+        Get
+            Return _shadow
+        End Get
+        Set(value As Boolean)
+            _shadow = value
+            Me.Refresh()
+        End Set
+    End Property
+    Public Property StartShadow() As Integer
+        Get
+            Return _startShadow
+        End Get
+        Set(value As Integer)
+            _startShadow = value
+            Me.Refresh()
+        End Set
+    End Property
+    Public Property EndShadow() As Integer
+        Get
+            Return _endShadow
+        End Get
+        Set(value As Integer)
+            _endShadow = value
+            Me.Refresh()
+        End Set
+    End Property
+    Public Property TopShadow() As Integer
+        Get
+            Return _topShadow
+        End Get
+        Set(value As Integer)
+            _topShadow = value
+            Me.Refresh()
+        End Set
+    End Property
+    Public Property BottomShadow() As Integer
+        Get
+            Return _bottomShadow
+        End Get
+        Set(value As Integer)
+            _bottomShadow = value
+            Me.Refresh()
+        End Set
+    End Property
+
+    Private Function GetGradientBrush(ByVal pointStart As Point, ByVal pointEnd As Point) As LinearGradientBrush
+        Return New LinearGradientBrush(pointStart, pointEnd,
+                                             Color.FromArgb(10, Color.Black),
+                                             Color.FromArgb(80, Color.Black))
+    End Function
+
+    Private Function GetWidtg(ByVal w As Integer) As Integer
+        If _shadow Then
+            w += _startShadow + _endShadow
+        End If
+        Return w
+    End Function
+
+    Private Function GetHeight(ByVal h As Integer) As Integer
+        If _shadow Then
+            h += _topShadow + _bottomShadow
+        End If
+        Return h
+    End Function
+
+    Private Function GetX(ByVal x As Integer) As Integer
+        If _shadow Then
+            x = x - _startShadow
+        End If
+        Return x
+    End Function
+
+    Private Function GetY(ByVal y As Integer) As Integer
+        If _shadow Then
+            y -= _topShadow
+        End If
+        Return y
+    End Function
+
+    ''' <summary>
+    ''' Rounded rectangle made of four corner arcs with diameter Radius, in the parent's
+    ''' coordinates.
+    ''' </summary>
+    Private Function GetGPShadow() As GraphicsPath
+        Dim w As Integer = GetWidtg(Me.Width)
+        Dim h As Integer = GetHeight(Me.Height)
+        Dim x As Integer = GetX(Me.Location.x)
+        Dim y As Integer = GetY(Me.Location.y)
+        Dim s As Integer = _radius
+        Dim gp As New GraphicsPath()
+        gp.StartFigure()
+        gp.AddArc(x, y, s, s, 180, 90)
+        gp.AddArc(x + w - s, y, s, s, 270, 90)
+        gp.AddArc(x + w - s, y + h - s, s, s, 0, 90)
+        gp.AddArc(x, y + h - s, s, s, 90, 90)
+        gp.CloseFigure()
+        Return gp
+    End Function
+
+
+    Private Sub PridatStin()
+        Dim r As Point = Me.Location
+        Dim p As Control = Me.Parent
+
+        ' Parent is Nothing until the box is added to a container, and messages arrive before
+        ' that, so the shadow is skipped then.
+        If IsNothing(p) = False Then
+            Dim bgrBrush = New SolidBrush(p.BackColor)
+
+
+            ' Clears the shadow area with the parent's colour first. The gradient is
+            ' semi-transparent and would darken with each repeat.
+            p.CreateGraphics().FillRectangle(
+                                             bgrBrush,
+                                             New Rectangle(
+                                             GetX(Me.Location.x),
+                                             GetY(Me.Location.y),
+                                             GetWidtg(Me.Width),
+                                             GetHeight(Me.Height)))
+            'Barva stinu'
+            Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
+            Dim br2 As New Point(GetX(Me.Location.x) + GetHeight(Me.Height), GetY(Me.Location.y) + GetWidtg(Me.Width))
+            Dim br = GetGradientBrush(br1, br2)
+            'Kresleni stinu'
+            Dim gp = GetGPShadow()
+            p.CreateGraphics().FillPath(br, gp)
+        End If
+
+    End Sub
+
+    Public Sub New()
+        InitializeComponent()
+        Me.Font = New Font(FontFamily.GenericSansSerif, 10)
+    End Sub
+
+
+    Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
+        MyBase.WndProc(m)
+        ' The Simple style has no drop-down button, so the border and button overlay are skipped
+        ' for it.
+        If m.Msg = WM_PAINT AndAlso Me.DropDownStyle <> ComboBoxStyle.Simple Then
+            Using g As Graphics = Graphics.FromHwnd(Me.Handle)
+                Using p As New Pen(_borderColor)
+                    ' The top and left edges take the border colour, and the right and bottom
+                    ' edges are white. Width - 1 and Height - 1 are the last pixel column and row.
+                    g.DrawLine(p, 0, 0, Me.Width, 0)
+                    g.DrawLine(p, 0, 0, 0, Me.Height)
+                    Using p2 As Pen = New Pen(Color.White)
+                        g.DrawLine(p2, Me.Width - 1, 0, Me.Width - 1, Me.Height)
+                        g.DrawLine(p2, 0, Me.Height - 1, Me.Width - 1, Me.Height - 1)
+                    End Using
+                    ' The Popup style puts the divider one pixel further left.
+                    Dim delta As Integer = If(Me.FlatStyle = FlatStyle.Popup, 1, 0)
+                    g.DrawLine(p, Me.Width - buttonWidth - delta, 0, Me.Width - buttonWidth - delta, Me.Height)
+                    ' Tints the button area with the button colour at alpha 100, so the native
+                    ' button stays visible underneath.
+                    g.FillRectangle(New SolidBrush(Color.FromArgb(100, _buttonColor)), New Rectangle(Me.Width - buttonWidth - 1, 1, buttonWidth, Me.Height - 2))
+                End Using
+            End Using
+        End If
+        ' Runs after every window message, not only WM_PAINT, so the shadow is redrawn on each
+        ' one.
+        PridatStin()
+
+    End Sub
+End Class
