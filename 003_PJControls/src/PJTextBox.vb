@@ -195,6 +195,7 @@ Public Class PJTextBox
             Using g As Graphics = Graphics.FromHwnd(Me.Handle)
                 PridatLines(g)
             End Using
+            PridatStin()
         End If
     End Sub
 

@@ -1,0 +1,67 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Pomocník testů: čekání s pumpováním zpráv a zavírání modálních oken, jejichž texty si pamatuje.
+''' </summary>
+Public Module Okna
+
+    ''' <summary>Texty modálních oken (titulek | obsah), která testy zavřely.</summary>
+    Public ReadOnly Zpravy As New List(Of String)
+    Private WithEvents Casovac As Windows.Forms.Timer
+
+    ''' <summary>Pumpuje zprávy, dokud podmínka neplatí, nejvýš timeout sekund.</summary>
+    Public Function Cekej(podminka As Func(Of Boolean), Optional timeout As Integer = 30) As Boolean
+        Dim konec = Date.Now.AddSeconds(timeout)
+        Do Until podminka()
+            If Date.Now > konec Then Return False
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>Zapne hlídání: každé modální okno se zavře a jeho text se zapíše do Zpravy.</summary>
+    Public Sub ZavirejModalni()
+        If SynchronizationContext.Current Is Nothing OrElse Not TypeOf SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then
+            SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        End If
+        Zpravy.Clear()
+        If Casovac Is Nothing Then
+            Casovac = New Windows.Forms.Timer With {.Interval = 100}
+            Casovac.Start()
+        End If
+    End Sub
+
+    Private Sub Casovac_Tick(sender As Object, e As EventArgs) Handles Casovac.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.Modal AndAlso f.Visible Then
+                Zpravy.Add(f.Text & " | " & TextOkna(f))
+                f.DialogResult = DialogResult.Cancel
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Obsah okna: texty jeho popisků, u MessageBoxu pod Mono jeho zpráva.</summary>
+    Private Function TextOkna(f As Form) As String
+        Dim pole = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If pole IsNot Nothing Then Return CStr(pole.GetValue(f))
+        Return String.Join(" ", Potomci(f).OfType(Of Label).Select(Function(l) l.Text))
+    End Function
+
+    Public Function Potomci(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Potomci(x)))
+    End Function
+
+    ''' <summary>Barva bodu obrazovky (snímek z X serveru, tedy i kresby mimo Paint).</summary>
+    Public Function BodObrazovky(p As Point) As Color
+        Using bmp As New Bitmap(1, 1)
+            Using g = Graphics.FromImage(bmp)
+                g.CopyFromScreen(p, Point.Empty, New Size(1, 1))
+            End Using
+            Return bmp.GetPixel(0, 0)
+        End Using
+    End Function
+End Module
