@@ -570,7 +570,7 @@ Public Class ExportFaktur
             ' to be replaced.
             Hlavni.BDetailObj.Enabled = False
             Dim correct As New LoadObj
-            correct.c(automat, True)
+            correct.NactiObjednavkyFirmy(automat, True)
 
         End If
 

@@ -38,7 +38,7 @@ Public Class Help
             ToolTip1.SetToolTip(.ChBIntCisObj, "Pro párování sestavy se použije interní číslo objednávky." & Chr(13) + Chr(10) &
                                 "POZOR - pokud není vyplněno nebude párování fungovat.")
             ToolTip1.SetToolTip(.ChBOnlyFakt, "Zobrazí se jen objednávky, které jsou označeny jako - fakturovat.")
-            ToolTip1.SetToolTip(.ChBOnlyFakt, "Zobrazí se jen objednávky s označení - Trvalý doklad.")
+            ToolTip1.SetToolTip(.ChBPemanentDok, "Zobrazí se jen objednávky s označení - Trvalý doklad.")
             ToolTip1.SetToolTip(.ChBNoRefresh, "Po odeslání se neprovede automatické načtení objednávek.")
             ToolTip1.SetToolTip(.TBVPjcrImport, "Zadejte přesný název volitelného parametru typu ""Text""," & Chr(13) + Chr(10) &
                                 "do kterého se přenese text ""jCR import z objednávky"".")

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports ZALNOVIA
+Imports PJK
 
 Public Class Hlavni
 
@@ -297,7 +297,7 @@ Public Class Hlavni
         If objkont.KontrForExport(exmess) = True Then
             BDetailObj.Enabled = False
             Dim objLoad As New LoadObj()
-            objLoad.Start(automat, False)
+            objLoad.NactiObjednavkyFirmy(automat, False)
         Else
             MessageBox.Show(exmess, "Chyba", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return

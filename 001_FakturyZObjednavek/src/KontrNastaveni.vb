@@ -2,7 +2,7 @@ Public Class KontrNastaveni
     ''' <summary>
     ''' The first failing check sets hlaska and returns False. On success, hlaska is left unchanged.
     ''' </summary>
-    Public Function b(ByRef hlaska As String) As Boolean
+    Public Function KontrForExport(ByRef hlaska As String) As Boolean
         With Hlavni
             If .PathPohoda = "" Then hlaska = "Není zadána cesta do adresáře sw Pohoda!" : Return False
             If .ServerName = "" And .SkrytSQL = False Then hlaska = "Není zadáno jméno SQL serveru!" : Return False

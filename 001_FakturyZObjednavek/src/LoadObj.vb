@@ -13,7 +13,7 @@ Public Class LoadObj
     Dim Progress As New Progress
     Private kontrXml As New KontrolaXml
     Private cis As New Cisla
-    Private WithEvents DejZas As New DejZas
+    Private WithEvents DejZas As New NactiZasoby
     Dim fileWork As New FileWork
     ''' <summary>
     ''' Set by NactiObjednavkyFirmy and read later in the completion handlers. When True, each stage
@@ -33,7 +33,7 @@ Public Class LoadObj
     ''' loop does not stop early, so with duplicate Ids the last match wins. With no match or an
     ''' empty list, both ByRef values stay as the caller set them.
     ''' </summary>
-    Private Sub DejDataZasoby(idPol As String, ByRef typKarty As String, ByRef mnozstvi As String, zasoby As List(Of DataZasoby))
+    Private Sub DejDataZasoby(idPol As String, ByRef typKarty As String, ByRef mnozstvi As String, zasoby As List(Of NactiZasoby.DataZasoby))
         For i As Integer = 0 To zasoby.Count - 1
             If zasoby(i).Id = idPol Then
                 typKarty = zasoby(i).Typ
@@ -128,7 +128,7 @@ Public Class LoadObj
         ' empty card type. Only lines with a stock id keep an empty unit; lines without one still
         ' get "Text".
         If Hlavni.ChBNotStavZas.Checked Then
-            NactiObj(New List(Of DataZasoby))
+            NactiObj(New List(Of NactiZasoby.DataZasoby))
         Else
             NactiZas()
         End If
@@ -138,7 +138,7 @@ Public Class LoadObj
     ''' Raised by DejZas when the asynchronous stock load ends. On error, the orders are not
     ''' processed and the main form is given back to the user.
     ''' </summary>
-    Private Sub DejZas_EndDejZas(zasoby As List(Of DataZasoby), chyba As String) Handles DejZas.EndDejZas
+    Private Sub DejZas_EndDejZas(zasoby As List(Of NactiZasoby.DataZasoby), chyba As String, loadZas As String) Handles DejZas.DejData
         Progress.Hide()
         If automat Then fileWork.WriteToLog(IO.Directory.GetCurrentDirectory & "\" & Application.ProductName & ".log", "Ukončeno načítání zásob.")
 
@@ -154,7 +154,7 @@ Public Class LoadObj
     End Sub
 
     ''' <summary>
-    ''' The main form stays disabled until DejZas raises EndDejZas.
+    ''' The main form stays disabled until DejZas raises DejData.
     ''' </summary>
     Public Sub NactiZas()
         With Hlavni
@@ -168,7 +168,7 @@ Public Class LoadObj
     ''' <summary>
     ''' zasoby may be empty; items then get no card type or stock unit.
     ''' </summary>
-    Public Sub NactiObj(zasoby As List(Of DataZasoby))
+    Public Sub NactiObj(zasoby As List(Of NactiZasoby.DataZasoby))
 
         If automat Then fileWork.WriteToLog(IO.Directory.GetCurrentDirectory & "\" & Application.ProductName & ".log", "Zahájeno zpracování načtených dat.")
         Progress.ShowIn(ProgressBarStyle.Marquee, "Zpracování dat", "Zpracování načtených objednávek ze software Pohoda.", "", "")

@@ -2,8 +2,8 @@ Imports System.IO
 Imports System.Net
 Imports System.Xml
 Public Class ObsluhaNastaveni
-    Dim zalnoviaFile As New ZALNOVIA.FileWork
-    Dim zalnoviaDate As New ZALNOVIA.DateWork
+    Dim zalnoviaFile As New PJK.FileWork
+    Dim zalnoviaDate As New PJK.DateWork
     ''' <summary>
     ''' Any failure, such as a missing file, too few items or a value CBool rejects, stops the
     ''' assignments at that point. Earlier fields keep their new values, later ones their old
@@ -12,7 +12,7 @@ Public Class ObsluhaNastaveni
     Public Sub NactiNast()
         Try
             With Hlavni
-                Dim LoadNast = New ZALNOVIA.ZpracNast
+                Dim LoadNast = New PJK.ZpracNast
                 .PoleNast = LoadNast.LoadNast("nastav.txt")
                 .PoleIni = LoadNast.LoadIni(False)
                 .PathPohoda = .PoleNast(0)
@@ -214,7 +214,7 @@ Public Class ObsluhaNastaveni
 
     Public Function GetListObjFromFile() As List(Of Hlavni.RowObj)
         Dim list As New List(Of Hlavni.RowObj)
-        Dim dtW As New ZALNOVIA.DateWork
+        Dim dtW As New PJK.DateWork
         With Hlavni
             Dim pathFile As String = .TBVybSou.Text
             ' Any path containing "http" is downloaded first. The returned local path replaces it,
