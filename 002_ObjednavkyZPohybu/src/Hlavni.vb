@@ -123,7 +123,7 @@ Public Class Hlavni
 
         'papiry
         Dim zacatek As New Help
-        zacatek.Zacatek()
+        zacatek.Napoveda()
 
         'adresy a sklady
         p2dAdresa = NactiAdrSkl.NactiAdresy(IcZak)
@@ -270,7 +270,7 @@ Public Class Hlavni
         ' Orders need at least one supplier checked.
         If CHLBDod.CheckedItems.Count > 0 Then
             Dim Objednav As New ExportObj
-            Objednav.Objedn()
+            Objednav.OdesliObj()
         Else
             messPJ.ShowIn("Chyba", "Je nutné mít vybraného alespoň jednoho dodavatele!")
         End If

@@ -3,7 +3,7 @@ Public Class KontrNastaveni
     ''' Returns True only when every check passes. On failure hlaska holds the message for the first
     ''' check that failed; on success it is left unchanged.
     ''' </summary>
-    Public Function Kontr(ByRef hlaska As String, odkud As String) As Boolean 'odkud bylo zavoláno 1 - MAIN 2 - NASTAVENI
+    Public Function KontrolaNastaveni(ByRef hlaska As String, odkud As String) As Boolean 'odkud bylo zavoláno 1 - MAIN 2 - NASTAVENI
         Dim vr As Boolean
         With Hlavni
 

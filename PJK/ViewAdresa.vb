@@ -1,0 +1,6 @@
+''' <summary>
+''' Okno adres; program ho zatím jen deklaruje a nic v něm neukazuje.
+''' </summary>
+Public Class ViewAdresa
+    Inherits Form
+End Class
