@@ -9,7 +9,10 @@ Public Module Okna
 
     ''' <summary>Texty modálních oken (titulek | obsah), která testy zavřely.</summary>
     Public ReadOnly Zpravy As New List(Of String)
-    Private WithEvents Casovac As Windows.Forms.Timer
+    ''' <summary>Obsluha modálního okna místo zavření; vrací True, když okno obsloužila.</summary>
+    Public Akce As Func(Of Form, Boolean)
+    Private Casovac As Windows.Forms.Timer
+    Private vlakno As Integer
 
     ''' <summary>Pumpuje zprávy, dokud podmínka neplatí, nejvýš timeout sekund.</summary>
     Public Function Cekej(podminka As Func(Of Boolean), Optional timeout As Integer = 30) As Boolean
@@ -28,15 +31,21 @@ Public Module Okna
             SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         End If
         Zpravy.Clear()
-        If Casovac Is Nothing Then
+        Akce = Nothing
+        ' Časovač tiká ve vlákně, které ho založilo; každé vlákno testu má svůj.
+        If Casovac Is Nothing OrElse vlakno <> Thread.CurrentThread.ManagedThreadId Then
             Casovac = New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler Casovac.Tick, AddressOf Casovac_Tick
+            vlakno = Thread.CurrentThread.ManagedThreadId
             Casovac.Start()
         End If
     End Sub
 
-    Private Sub Casovac_Tick(sender As Object, e As EventArgs) Handles Casovac.Tick
+    Private Sub Casovac_Tick(sender As Object, e As EventArgs)
+        If sender IsNot Casovac Then Return
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.Modal AndAlso f.Visible Then
+                If Akce IsNot Nothing AndAlso Akce(f) Then Continue For
                 Zpravy.Add(f.Text & " | " & TextOkna(f))
                 f.DialogResult = DialogResult.Cancel
                 f.Close()
@@ -54,6 +63,17 @@ Public Module Okna
     Public Function Potomci(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Potomci(x)))
     End Function
+
+    ''' <summary>Klik na tlačítko okna s daným textem až ze smyčky zpráv okna (ne uvnitř tiku).</summary>
+    Public Sub Klikni(f As Form, text As String)
+        Dim b = Potomci(f).OfType(Of Button).First(Function(x) x.Text = text)
+        f.BeginInvoke(New Action(AddressOf b.PerformClick))
+    End Sub
+
+    ''' <summary>Vyvolá chráněnou metodu On* prvku, jako by ji vyvolal uživatel (dvojklik, klik myší).</summary>
+    Public Sub Udalost(c As Control, metoda As String, e As EventArgs)
+        GetType(Control).GetMethod(metoda, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(c, {e})
+    End Sub
 
     ''' <summary>Barva bodu obrazovky (snímek z X serveru, tedy i kresby mimo Paint).</summary>
     Public Function BodObrazovky(p As Point) As Color

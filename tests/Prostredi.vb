@@ -9,10 +9,11 @@ Public Module Prostredi
     Public Const Heslo As String = "heslo"
 
     ''' <summary>Založí pracovní složku a databázi; vrací jméno databáze.</summary>
-    Public Function Priprav() As String
+    Public Function Priprav(Optional slozky As Boolean = True) As String
         Dim db = "T" & Guid.NewGuid.ToString("N").Substring(0, 10)
         Dim slozka = IO.Path.Combine(IO.Path.GetTempPath, "pjtest", db)
-        For Each s In {"xml/response", "data"}
+        IO.Directory.CreateDirectory(slozka)
+        For Each s In If(slozky, {"xml", "data"}, {})
             IO.Directory.CreateDirectory(IO.Path.Combine(slozka, s))
         Next
         Environment.CurrentDirectory = slozka
@@ -25,6 +26,12 @@ Public Module Prostredi
     Public Function Data(db As String) As String
         Return IO.Path.Combine(CestaPohoda, "data", db & ".xml")
     End Function
+
+    ''' <summary>nastav.txt a nastav.ini programu pro zástupce Pohody (SQL pole skrytá).</summary>
+    Public Sub ZapisNastaveni(db As String)
+        Zapis("nastav.txt", String.Join(vbLf, CestaPohoda, "", db, "", Uzivatel, "False", "False"))
+        Zapis("nastav.ini", String.Join(vbLf, Ico, "", Heslo, "False", "", "False", "True"))
+    End Sub
 
     Public Function Zapis(jmeno As String, obsah As String) As String
         IO.File.WriteAllText(IO.Path.Combine(Environment.CurrentDirectory, jmeno), obsah)

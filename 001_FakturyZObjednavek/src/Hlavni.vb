@@ -675,10 +675,9 @@ Public Class Hlavni
         ''Nastaveni poctu viditelnych polozek
         LPocPol.Text = GVData.Rows.GetRowCount(DataGridViewElementStates.Visible)
         PocFak()
-        ' SetVse runs last. With ChBVse unchecked it resets every mark to "Ne", including marks
-        ' set by double-click. The ChBOnlyFakt filter above was applied to the marks as they stood
-        ' before this reset.
-        SetVse()
+        ' SetVse runs last and only with ChBVse checked, so it marks the rows left visible; marks
+        ' set by double-click or from the order file stay otherwise.
+        If ChBVse.Checked Then SetVse()
 
     End Sub
 

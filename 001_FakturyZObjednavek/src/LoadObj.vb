@@ -381,6 +381,7 @@ Public Class LoadObj
                             celkem_na_obj = Nothing
                             moss_ids = ""
                             moss_evid = ""
+                            trv_dok = ""
 
                         ElseIf (read.NodeType = XmlNodeType.EndElement) And OrderItem And read.Name = "ord:orderItem" Then
                             ' An item line is written when its ord:orderItem ends. It uses id_obj
