@@ -77,7 +77,7 @@ Public Class CisSestavy
             Return
         End If
         IO.File.WriteAllLines(SouborUctu(), zaznamy.Select(Function(z) String.Join(";", KontrolaXml.Hodnota(z, "id"), KontrolaXml.Hodnota(z, "numberAccount"), KontrolaXml.Hodnota(z, "codeBank"))))
-        NaplnUcty(GVSest.Rows.Cast(Of DataGridViewRow).Select(Function(r) "" & r.Cells(4).Value))
+        NaplnUcty(GVSest.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr("" & r.Cells(4).Value)))
         messPJ.ShowIn("Info", "Načteno bankovních účtů: " & zaznamy.Count)
     End Sub
 End Class

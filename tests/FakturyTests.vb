@@ -157,4 +157,204 @@ Public Class FakturyTests
             Zavri(frm)
         End Try
     End Sub
+
+    Private Sub DvojKlik(frm As Hlavni, cisObj As String)
+        frm.GVData.CurrentCell = Radek(frm, cisObj).Cells(frm.CisObj)
+        Okna.Udalost(frm.GVData, "OnDoubleClick", EventArgs.Empty)
+    End Sub
+
+    Private Sub Klik(c As Control)
+        Okna.Udalost(c, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+    End Sub
+
+    Private Function Viditelne(frm As Hlavni) As String
+        Return String.Join(",", frm.GVData.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Visible).Select(Function(r) r.Cells(frm.CisObj).Value))
+    End Function
+
+    <Fact>
+    Public Sub OznaceniAFiltry_DvojklikVseVyriditDoFiltryPoctyBarvy()
+        Dim frm = Spust()
+        Try
+            NactiBrezen(frm)
+            ' Bez souboru objednávek se k fakturaci označí všechny nevyřízené; vyřízená je skrytá.
+            Assert.Equal("2", frm.LPocFak.Text)
+            Assert.Equal("OBJ001,OBJ002", Viditelne(frm))
+            Assert.Equal(Color.LightGray, Radek(frm, "OBJ003").DefaultCellStyle.BackColor)
+            DvojKlik(frm, "OBJ001")
+            Assert.Equal("Ne", Radek(frm, "OBJ001").Cells(frm.Fak).Value)
+            Assert.Equal("1", frm.LPocFak.Text)
+
+            frm.ChBVse.Checked = True
+            Klik(frm.ChBVse)
+            Assert.Equal("2", frm.LPocFak.Text)
+            frm.ChBVse.Checked = False
+            Klik(frm.ChBVse)
+            Assert.Equal("0", frm.LPocFak.Text)
+
+            frm.CHBVyridDo.Checked = True
+            frm.DTVyridDo.Value = New Date(2026, 3, 20)
+            Assert.Equal("Ano", Radek(frm, "OBJ001").Cells(frm.Fak).Value)
+            Assert.Equal("1", frm.LPocFak.Text)
+
+            frm.ChBVyrizene.Checked = True
+            Klik(frm.ChBVyrizene)
+            Assert.Equal("OBJ001,OBJ002,OBJ003", Viditelne(frm))
+            Assert.Equal("3", frm.LPocPol.Text)
+            DvojKlik(frm, "OBJ003")
+            Assert.Contains("již označena jako vyřízená", Okna.Zpravy.Last)
+            Assert.Equal("Ne", Radek(frm, "OBJ003").Cells(frm.Fak).Value)
+            frm.ChBPemanentDok.Checked = True
+            Klik(frm.ChBPemanentDok)
+            Assert.Equal("OBJ001", Viditelne(frm))
+            frm.ChBPemanentDok.Checked = False
+            frm.ChBOnlyFakt.Checked = True
+            Klik(frm.ChBOnlyFakt)
+            Assert.Equal("OBJ001", Viditelne(frm))
+            Assert.Equal("1", frm.LPocPol.Text)
+        Finally
+            Zavri(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DetailObjednavky_PolozkyAktualniObjednavky()
+        Dim frm = Spust()
+        Try
+            NactiBrezen(frm)
+            For Each obj In {"OBJ001", "OBJ002"}
+                frm.GVData.CurrentCell = Radek(frm, obj).Cells(frm.CisObj)
+                frm.BDetailObj.PerformClick()
+                Assert.False(frm.Enabled)
+                Dim detail = Application.OpenForms.OfType(Of PJK.ViewDetailObj).Single
+                Dim gv = Okna.Potomci(detail).OfType(Of DataGridView).Single
+                Dim texty = gv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & "/" & r.Cells(3).Value & "/" & r.Cells(4).Value).ToArray
+                Assert.Equal(If(obj = "OBJ001", {"Šroub M6/2/ks", "Doprava/1/Text"}, {"Matice M6/4/bal"}), texty)
+                detail.Close()
+                Assert.True(frm.Enabled)
+            Next
+        Finally
+            Zavri(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PridatSestavu_TabulkaABankovniUcty()
+        Dim frm = Spust()
+        Try
+            Dim ulozeno = False
+            Okna.Akce = Function(f)
+                            If Not TypeOf f Is PJK.CisSestavy Then Return False
+                            Dim gv = Okna.Potomci(f).OfType(Of DataGridView).Single
+                            If gv.Rows.Cast(Of DataGridViewRow).All(Function(r) r.IsNewRow) Then
+                                gv.Rows.Add("CZ", "5", "", True, "")
+                                Okna.Klikni(f, "Načíst účty z Pohody")
+                            ElseIf Not ulozeno And Okna.Zpravy.Any(Function(z) z.Contains("Načteno bankovních účtů: 2")) Then
+                                gv.Rows(0).Cells(4).Value = "987654321/0800"
+                                ulozeno = True
+                                Okna.Klikni(f, "Uložit")
+                            End If
+                            Return True
+                        End Function
+            frm.BAddPrint.PerformClick()
+            Assert.Equal({"3;123456789;0100", "4;987654321;0800"}, IO.File.ReadAllLines("data/BankUcty.txt"))
+            Assert.Equal({"CZ;5;;True;987654321/0800"}, IO.File.ReadAllLines("data/sestavy.txt"))
+            Assert.True(frm.Enabled)
+        Finally
+            Zavri(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OdeslatFaktury_VarovaniNicOznacenoAFakturyVPohode()
+        Dim frm = Spust()
+        Try
+            Zapis("data/BankUcty.txt", "3;123456789;0100")
+            Zapis("data/sestavy.txt", "CZ;5;;False;123456789/0100" & vbLf & "DE;6;;True;")
+            frm.TBVybSou.Text = Zapis("obj.csv", "OBJ001;02.03.2026;CZ" & vbLf & "OBJ002;10.03.2026;DE")
+            Okna.Udalost(frm.TBVybSou, "OnLeave", EventArgs.Empty)
+            NactiBrezen(frm)
+            DvojKlik(frm, "OBJ001")
+            DvojKlik(frm, "OBJ002")
+            Okna.Zpravy.Clear()
+            frm.BExpFak.PerformClick()
+            Assert.Equal(2, Okna.Zpravy.Count)
+            Assert.Contains("OSS nebo OSS důkazní prostředek", Okna.Zpravy(0))
+            Assert.Contains("Není vybrána žádná objednávka", Okna.Zpravy(1))
+            frm.ChBIntCisObj.Checked = True
+            Radek(frm, "OBJ003").Cells(frm.IntCObj).Value = ""
+            Okna.Zpravy.Clear()
+            frm.BExpFak.PerformClick()
+            Assert.Contains("Je zvoleno použít interní číslo", Okna.Zpravy(0))
+            frm.ChBIntCisObj.Checked = False
+
+            Zapis("data/sestavy.txt", "CZ;5;;False;123456789/0100" & vbLf & "DE;6;DE123;True;")
+            DvojKlik(frm, "OBJ001")
+            DvojKlik(frm, "OBJ002")
+            frm.RBVydfak.Checked = True
+            frm.ChBIntCObjVS.Checked = True
+            frm.ChBPrint.Checked = True
+            frm.TBIntNote.Text = "Poznámka"
+            Okna.Zpravy.Clear()
+            frm.BExpFak.PerformClick()
+            Assert.True(Okna.Cekej(Function() Okna.Zpravy.Any(Function(z) z.Contains("Načítání dokončeno")) And frm.Enabled), String.Join("; ", Okna.Zpravy))
+            Assert.Contains("Faktury odeslány.", Okna.Zpravy(0))
+            ' Obnovené objednávky: obě jsou vyřízené fakturou vydanou.
+            Assert.Equal("Ano", Radek(frm, "OBJ001").Cells(frm.Vyr).Value)
+            Assert.Equal("Ano", Radek(frm, "OBJ002").Cells(frm.Vyr).Value)
+
+            Dim fak = XDocument.Load(Prostredi.Data(db)).Root.<lst:invoice>.Skip(2).ToList
+            Assert.Equal(2, fak.Count)
+            Assert.Equal({"issuedInvoice", "Fakturujeme Vám na základě objednávky: INT-1", "INT-1", "Poznámka", "3", "5", "1"},
+                         {fak(0)...<inv:invoiceType>.Value, fak(0)...<inv:text>.Value, fak(0)...<inv:symVar>.Value, fak(0)...<inv:intNote>.Value,
+                          fak(0)...<inv:account>.<typ:id>.Value, fak(0)...<inv:print>...<typ:id>.Value & fak(0).Descendants.First(Function(x) x.Name.LocalName = "report").Value, fak(0)...<typ:sourceDocument>.<typ:id>.Value})
+            Assert.Equal({"DE", "A", "nonSubsume", "none", "EUR", "50", "6"},
+                         {fak(1)...<inv:MOSS>.<typ:ids>.Value, fak(1)...<inv:evidentiaryResourcesMOSS>.<typ:ids>.Value, fak(1)...<inv:classificationVAT>.<typ:classificationVATType>.Value,
+                          fak(1)...<inv:roundingDocument>.Value, fak(1)...<inv:foreignCurrency>.<typ:currency>.<typ:ids>.Value, fak(1)...<inv:foreignCurrency>.<typ:priceSum>.Value,
+                          fak(1).Descendants.First(Function(x) x.Name.LocalName = "report").Value})
+            Assert.Empty(fak(1)...<inv:regVATinEU>)
+        Finally
+            Zavri(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Automat_NactiFakturujeAZavre()
+        db = Priprav()
+        ZapisNastaveni(db)
+        Dim soubor = Zapis("obj.csv", "OBJ001;02.03.2026;CZ")
+        Zapis("nastav.csv", "01.03.2026;31.03.2026;False;False;False;False;True;False;False;False;" & soubor & ";True;59;False")
+        Dim psi As New ProcessStartInfo("mono", """" & IO.Path.Combine(CestaPohoda, "FakturyZObjednavek.exe") & """ automat") With {.UseShellExecute = False, .WorkingDirectory = Environment.CurrentDirectory}
+        Using p = Process.Start(psi)
+            Assert.True(p.WaitForExit(90000))
+        End Using
+        Dim log = IO.File.ReadAllText("FakturyZObjednavek.log")
+        For Each krok In {"Program spuštěn.", "Ukončeno načítání zásob.", "Zahájeno odesílání faktur."}
+            Assert.Contains(krok, log)
+        Next
+        Dim data = XDocument.Load(Prostredi.Data(db)).Root
+        Assert.Equal("1", data.<lst:invoice>.Last...<typ:sourceDocument>.<typ:id>.Value)
+        Assert.Equal("true", data.<lst:order>.First...<ord:isExecuted>.Value)
+        Assert.False(IO.File.Exists("nastav.csv") AndAlso IO.File.ReadAllText("nastav.csv").Contains("02.03.2026"))
+    End Sub
+
+    <Fact>
+    Public Sub Zavreni_UlozeniStavuOknaAObnoveni()
+        Dim frm = Spust()
+        frm.DTOd.Value = New Date(2026, 3, 5)
+        frm.ChBVyrizene.Checked = True
+        frm.RBZalFak.Checked = True
+        frm.TBOddel.Text = ","
+        frm.TBVPjcrImport.Text = "Param"
+        frm.ChBPemanentDok.Checked = True
+        Zavri(frm)
+        Assert.True(IO.File.Exists("nastav.csv"))
+        frm = FakturyZObjednavek.My.MyProject.Forms.Hlavni
+        frm.Show()
+        Try
+            Assert.Equal(New Date(2026, 3, 5), frm.DTOd.Value.Date)
+            Assert.Equal("True True , Param True", String.Join(" ", frm.ChBVyrizene.Checked, frm.RBZalFak.Checked, frm.TBOddel.Text, frm.TBVPjcrImport.Text, frm.ChBPemanentDok.Checked))
+        Finally
+            Zavri(frm)
+        End Try
+    End Sub
 End Class
