@@ -21,13 +21,6 @@ Public Class FakturyTests
         Return frm
     End Function
 
-    Private Sub Zavri(frm As Hlavni)
-        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot frm).ToList
-            f.Dispose()
-        Next
-        frm.Close()
-    End Sub
-
     ''' <summary>Načte objednávky března 2026 ze zástupce a počká na konec načítání.</summary>
     Private Sub NactiBrezen(frm As Hlavni)
         frm.DTOd.Value = New Date(2026, 3, 1)
@@ -56,7 +49,7 @@ Public Class FakturyTests
             Assert.True(IO.Directory.Exists("xml") And IO.Directory.Exists("data"))
             Assert.Empty(Okna.Zpravy)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -78,7 +71,7 @@ Public Class FakturyTests
             Assert.True(frm.SkrytSQL)
             Assert.Equal("JINA", IO.File.ReadAllLines("nastav.txt")(2))
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -124,7 +117,7 @@ Public Class FakturyTests
             End Using
             Assert.EndsWith("OBJ004/01.05.2026/CZ", Okna.Zpravy.Last)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -154,7 +147,7 @@ Public Class FakturyTests
             NactiBrezen(frm)
             Assert.Equal("1;OBJ001;101;Šroub M6;" & 20.5.ToString("F2") & ";2;;;true", IO.File.ReadAllLines("data/pol_obj.txt")(0))
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -212,7 +205,7 @@ Public Class FakturyTests
             Assert.Equal("OBJ001", Viditelne(frm))
             Assert.Equal("1", frm.LPocPol.Text)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -233,7 +226,7 @@ Public Class FakturyTests
                 Assert.True(frm.Enabled)
             Next
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -260,7 +253,7 @@ Public Class FakturyTests
             Assert.Equal({"CZ;5;;True;987654321/0800"}, IO.File.ReadAllLines("data/sestavy.txt"))
             Assert.True(frm.Enabled)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -313,7 +306,7 @@ Public Class FakturyTests
                           fak(1).Descendants.First(Function(x) x.Name.LocalName = "report").Value})
             Assert.Empty(fak(1)...<inv:regVATinEU>)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -346,7 +339,7 @@ Public Class FakturyTests
         frm.TBOddel.Text = ","
         frm.TBVPjcrImport.Text = "Param"
         frm.ChBPemanentDok.Checked = True
-        Zavri(frm)
+        Okna.Zavri(frm)
         Assert.True(IO.File.Exists("nastav.csv"))
         frm = FakturyZObjednavek.My.MyProject.Forms.Hlavni
         frm.Show()
@@ -354,7 +347,7 @@ Public Class FakturyTests
             Assert.Equal(New Date(2026, 3, 5), frm.DTOd.Value.Date)
             Assert.Equal("True True , Param True", String.Join(" ", frm.ChBVyrizene.Checked, frm.RBZalFak.Checked, frm.TBOddel.Text, frm.TBVPjcrImport.Text, frm.ChBPemanentDok.Checked))
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 End Class

@@ -22,13 +22,6 @@ Public Class ObjednavkyTests
         Return frm
     End Function
 
-    Private Sub Zavri(frm As Hlavni)
-        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot frm).ToList
-            f.Dispose()
-        Next
-        frm.Close()
-    End Sub
-
     Private Function Radky(frm As Hlavni) As String()
         Return frm.GVData.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToArray
     End Function
@@ -57,7 +50,7 @@ Public Class ObjednavkyTests
             Assert.StartsWith("Tuto hodnotu lze měnit", frm.GVData.Columns(frm.Objednat).ToolTipText)
             Assert.Empty(Okna.Zpravy)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -77,7 +70,7 @@ Public Class ObjednavkyTests
             Assert.Equal("11223344", frm.IcZak)
             Assert.True(frm.SkrytSQL)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -97,7 +90,7 @@ Public Class ObjednavkyTests
             Assert.Equal({"1;HLAVNI;Hlavní sklad", "2;VEDLEJSI;Vedlejší sklad"}, IO.File.ReadAllLines("data/sklady_" & Ico & ".txt"))
             Assert.Equal({"7;Alfa s.r.o.;", "8;Beta GmbH;"}, IO.File.ReadAllLines("data/adresy_" & Ico & ".txt"))
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -119,7 +112,7 @@ Public Class ObjednavkyTests
             Okna.Udalost(frm.CBSklad, "OnKeyUp", New KeyEventArgs(Keys.Enter))
             Assert.Equal("VEDLEJSI", frm.CBSklad.Text)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -146,7 +139,7 @@ Public Class ObjednavkyTests
             Assert.Equal({"Alfa s.r.o.", "Beta GmbH"}, frm.CHLBDod.Items.Cast(Of String))
             Assert.Equal("3", frm.LPolozek.Text)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -168,7 +161,7 @@ Public Class ObjednavkyTests
             Okna.Udalost(frm.ChbOnly, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
             Assert.Equal(3, Radky(frm).Length)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -197,7 +190,7 @@ Public Class ObjednavkyTests
             frm.ChBObjMn.Checked = False
             Assert.Equal(0, frm.GVData.Rows(2).Cells(frm.Objednat).Value)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -223,7 +216,7 @@ Public Class ObjednavkyTests
             Assert.Equal({"5:MATICE:HLAVNI"}, obj(1)...<ord:orderItem>.Select(Function(p) p.<ord:quantity>.Value & ":" & p...<typ:stockItem>.<typ:ids>.Value & ":" & p...<typ:store>.<typ:ids>.Value))
             Assert.Equal("Z testu", obj(0)...<ord:intNote>.Value)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 
@@ -234,7 +227,7 @@ Public Class ObjednavkyTests
         frm.CBSklad.Text = "HLAVNI"
         frm.DTDo.Value = New Date(2026, 3, 31)
         frm.ChbOnly.Checked = True
-        Zavri(frm)
+        Okna.Zavri(frm)
         frm = ObjednavkyZPohybu.My.MyProject.Forms.Hlavni
         frm.Show()
         Try
@@ -243,7 +236,7 @@ Public Class ObjednavkyTests
             Assert.Equal(New Date(2026, 3, 31), frm.DTDo.Value.Date)
             Assert.True(frm.ChbOnly.Checked)
         Finally
-            Zavri(frm)
+            Okna.Zavri(frm)
         End Try
     End Sub
 End Class

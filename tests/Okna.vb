@@ -64,6 +64,14 @@ Public Module Okna
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Potomci(x)))
     End Function
 
+    ''' <summary>Zavře hlavní okno programu a všechna okna, která nechal otevřená.</summary>
+    Public Sub Zavri(frm As Form)
+        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot frm).ToList
+            f.Dispose()
+        Next
+        frm.Close()
+    End Sub
+
     ''' <summary>Klik na tlačítko okna s daným textem až ze smyčky zpráv okna (ne uvnitř tiku).</summary>
     Public Sub Klikni(f As Form, text As String)
         Dim b = Potomci(f).OfType(Of Button).First(Function(x) x.Text = text)
