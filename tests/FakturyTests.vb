@@ -47,6 +47,8 @@ Public Class FakturyTests
             Assert.Equal("Načteno obj. k fakt.: 1", frm.LLoadPoc.Text)
             Assert.Equal(15, frm.GVData.Columns.Count)
             Assert.True(IO.Directory.Exists("xml") And IO.Directory.Exists("data"))
+            Assert.Contains("označeny jako - fakturovat", Okna.Tip(frm.ChBOnlyFakt))
+            Assert.Contains("Trvalý doklad", Okna.Tip(frm.ChBPemanentDok))
             Assert.Empty(Okna.Zpravy)
         Finally
             Okna.Zavri(frm)

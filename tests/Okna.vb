@@ -64,6 +64,15 @@ Public Module Okna
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Potomci(x)))
     End Function
 
+    ''' <summary>Text bubliny prvku z ToolTipu, který se na prvek pověsil (je handlerem jeho MouseEnter).</summary>
+    Public Function Tip(c As Control) As String
+        Dim klic = GetType(Control).GetField("MouseEnterEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Dim udalosti = CType(GetType(ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(c), ComponentModel.EventHandlerList)
+        Dim d = udalosti(klic)
+        If d Is Nothing Then Return ""
+        Return String.Join(" ", d.GetInvocationList.Select(Function(h) h.Target).OfType(Of ToolTip).Select(Function(t) t.GetToolTip(c)))
+    End Function
+
     ''' <summary>Zavře hlavní okno programu a všechna okna, která nechal otevřená.</summary>
     Public Sub Zavri(frm As Form)
         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot frm).ToList
