@@ -312,16 +312,29 @@ Public Class FakturyTests
         End Try
     End Sub
 
+    ''' <summary>Spustí program jako jeho start s argumentem automat v pracovní složce; vrací jeho kód ukončení.</summary>
+    Private Function Automat() As Integer
+        Dim psi As New ProcessStartInfo("mono", """" & IO.Path.Combine(CestaPohoda, "FakturyZObjednavek.exe") & """ automat") With {.UseShellExecute = False, .WorkingDirectory = Environment.CurrentDirectory}
+        Using p = Process.Start(psi)
+            Assert.True(p.WaitForExit(90000))
+            Return p.ExitCode
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Automat_BezObjednavekZapiseAZavre()
+        ZapisNastaveni(Priprav())
+        Assert.Equal(0, Automat())
+        Assert.Contains("Nenalezeny žádné objednávky pro export.", IO.File.ReadAllText("FakturyZObjednavek.log"))
+    End Sub
+
     <Fact>
     Public Sub Automat_NactiFakturujeAZavre()
         db = Priprav()
         ZapisNastaveni(db)
         Dim soubor = Zapis("obj.csv", "OBJ001;02.03.2026;CZ")
         Zapis("nastav.csv", "01.03.2026;31.03.2026;False;False;False;False;True;False;False;False;" & soubor & ";True;59;False")
-        Dim psi As New ProcessStartInfo("mono", """" & IO.Path.Combine(CestaPohoda, "FakturyZObjednavek.exe") & """ automat") With {.UseShellExecute = False, .WorkingDirectory = Environment.CurrentDirectory}
-        Using p = Process.Start(psi)
-            Assert.True(p.WaitForExit(90000))
-        End Using
+        Assert.Equal(0, Automat())
         Dim log = IO.File.ReadAllText("FakturyZObjednavek.log")
         For Each krok In {"Program spuštěn.", "Ukončeno načítání zásob.", "Zahájeno odesílání faktur."}
             Assert.Contains(krok, log)

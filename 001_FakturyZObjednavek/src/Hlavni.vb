@@ -194,7 +194,7 @@ Public Class Hlavni
             .Columns(14).Width = 80
 
             .RowHeadersWidth = 15
-            .RowTemplate.Height = 18
+            .RowTemplate.Height = 19
             .CellBorderStyle = DataGridViewCellBorderStyle.SunkenHorizontal
             .ColumnHeadersHeight = 20
             .MultiSelect = False
@@ -217,13 +217,13 @@ Public Class Hlavni
         ''Nastaveni automaticke fakturace
         If automat Then
             ' Unattended mode starts the load through the button handler. With an empty order list
-            ' it logs and closes the form at once.
+            ' it logs and closes the form as soon as Load is over.
             If listObj.Count > 0 Then
                 fileWork.WriteToLog(IO.Directory.GetCurrentDirectory & "\" & Application.ProductName & ".log", "Program spuštěn.")
                 BLoadObj.PerformClick()
             Else
                 fileWork.WriteToLog(IO.Directory.GetCurrentDirectory & "\" & Application.ProductName & ".log", "Nenalezeny žádné objednávky pro export.")
-                Me.Close()
+                Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
             End If
         End If
 

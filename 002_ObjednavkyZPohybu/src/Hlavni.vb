@@ -109,7 +109,7 @@ Public Class Hlavni
             CisDod = 6
 
             .RowHeadersWidth = 15
-            .RowTemplate.Height = 18
+            .RowTemplate.Height = 19
             .CellBorderStyle = DataGridViewCellBorderStyle.SunkenHorizontal
             .ColumnHeadersHeight = 20
             .MultiSelect = False
