@@ -91,6 +91,12 @@ Public Class FakturyTests
             Assert.Contains("OBJ001/02.03.2026/CZ" & vbCrLf & "OBJ002/10.03.2026/DE", Okna.Zpravy.Last)
             Assert.Equal(New Date(2026, 3, 2), frm.DTOd.Value.Date)
             Assert.Equal(New Date(2026, 3, 10), frm.DTDo.Value.Date)
+            ' Datum, které se v jazyce prostředí nepřečte, rozsah nemění.
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            frm.TBVybSou.Text = Zapis("obj.csv", "OBJ001,2026-03-13,CZ")
+            frm.BViewObj.PerformClick()
+            Assert.Equal(New Date(2026, 3, 2), frm.DTOd.Value.Date)
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("cs-CZ")
 
             ' XML s vlastními jmény prvků.
             frm.RBXml.Checked = True
@@ -99,9 +105,9 @@ Public Class FakturyTests
             frm.TBDatObj.Text = "DATUM"
             frm.TBTypObj.Text = "TYP"
             frm.TBDatumFormat.Text = "DD/MM/RRRR"
-            frm.TBVybSou.Text = Zapis("obj.xml", "<OBJ><ITEM><CISLO>OBJ003</CISLO><DATUM>12/03/2026</DATUM><TYP>SK</TYP></ITEM></OBJ>")
+            frm.TBVybSou.Text = Zapis("obj.xml", "<OBJ><ITEM><CISLO/><DATUM>01/03/2026</DATUM><TYP>DE</TYP></ITEM><ITEM><CISLO>OBJ003</CISLO><DATUM>12/03/2026</DATUM><TYP>SK</TYP></ITEM></OBJ>")
             frm.BViewObj.PerformClick()
-            Assert.EndsWith("OBJ003/12.03.2026/SK", Okna.Zpravy.Last)
+            Assert.EndsWith(vbCrLf & "/01.03.2026/DE" & vbCrLf & "OBJ003/12.03.2026/SK", Okna.Zpravy.Last)
 
             ' Adresa http: soubor se stáhne do složky xml.
             Using server As New Net.HttpListener
@@ -148,6 +154,13 @@ Public Class FakturyTests
             Okna.Zpravy.Clear()
             NactiBrezen(frm)
             Assert.Equal("1;OBJ001;101;Šroub M6;" & 20.5.ToString("F2") & ";2;;;true", IO.File.ReadAllLines("data/pol_obj.txt")(0))
+
+            ' Chyba volání Pohody načítání ukončí; dřívější odpověď se znovu nečte.
+            frm.PathPohoda = IO.Directory.CreateDirectory("bezpohody").FullName
+            Okna.Zpravy.Clear()
+            frm.BLoadObj.PerformClick()
+            Assert.True(Okna.Cekej(Function() Okna.Zpravy.Any(Function(z) z.Contains("Nahlášena chyba")) And frm.Enabled))
+            Assert.Equal(0, frm.GVData.Rows.Count)
         Finally
             Okna.Zavri(frm)
         End Try
@@ -331,9 +344,14 @@ Public Class FakturyTests
     <Fact>
     Public Sub Automat_NactiFakturujeAZavre()
         db = Priprav()
-        ZapisNastaveni(db)
         Dim soubor = Zapis("obj.csv", "OBJ001;02.03.2026;CZ")
         Zapis("nastav.csv", "01.03.2026;31.03.2026;False;False;False;False;True;False;False;False;" & soubor & ";True;59;False")
+        ' Neúplné nastavení: chyba jde do logu a program se zavře.
+        Zapis("nastav.txt", String.Join(vbLf, CestaPohoda, "", "", "", Uzivatel, "False", "False"))
+        Zapis("nastav.ini", String.Join(vbLf, Ico, "", Heslo, "False", "", "False", "True"))
+        Assert.Equal(0, Automat())
+        Assert.Contains("Není zadáno jméno databáze", IO.File.ReadAllText("FakturyZObjednavek.log"))
+        ZapisNastaveni(db)
         Assert.Equal(0, Automat())
         Dim log = IO.File.ReadAllText("FakturyZObjednavek.log")
         For Each krok In {"Program spuštěn.", "Ukončeno načítání zásob.", "Zahájeno odesílání faktur."}

@@ -30,6 +30,16 @@ Public Class PJControlsTests
         Assert.Equal("20", nud.Value)
         nud.Value = "5"
         Assert.Equal("20", nud.Value)
+
+        ' Samotné "-" se nepřevede: MinValue ho nechá být a tlačítka ho berou jako 0.
+        nud.Value = "-"
+        nud.MinValue = 0
+        Assert.Equal("-", nud.Value)
+        Vnitrni(Of Button)(nud, "bt").PerformClick()
+        Assert.Equal("1", nud.Value)
+        nud.Value = "-"
+        Vnitrni(Of Button)(nud, "bd").PerformClick()
+        Assert.Equal("0", nud.Value)
     End Sub
 
     <Fact>

@@ -293,13 +293,19 @@ Public Class Hlavni
 
         Dim exmess As String = ""
         Dim objkont As New KontrNastaveni
-        ' On failure the error box is shown even when running unattended.
+        ' On failure an unattended run logs the error and closes the form as soon as Load is
+        ' over; otherwise the error box is shown.
         If objkont.KontrForExport(exmess) = True Then
             BDetailObj.Enabled = False
             Dim objLoad As New LoadObj()
             objLoad.NactiObjednavkyFirmy(automat, False)
         Else
-            MessageBox.Show(exmess, "Chyba", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If automat Then
+                fileWork.WriteToLog(IO.Directory.GetCurrentDirectory & "\" & Application.ProductName & ".log", exmess)
+                Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
+            Else
+                MessageBox.Show(exmess, "Chyba", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
             Return
         End If
 
@@ -523,10 +529,9 @@ Public Class Hlavni
             If Not TBVybSou.Text = "" Then .InitialDirectory = Path.GetDirectoryName(TBVybSou.Text)
             If RBCsv.Checked Then .Filter = "CSV File|*.csv" Else .Filter = "XML File|*.xml"
 
-            ' Clearing FileName means a cancelled dialog leaves an empty path in TBVybSou.
+            ' A cancelled dialog leaves the path in TBVybSou as it was.
             .FileName = ""
-            .ShowDialog()
-            TBVybSou.Text = .FileName
+            If .ShowDialog() = DialogResult.OK Then TBVybSou.Text = .FileName
         End With
 
     End Sub

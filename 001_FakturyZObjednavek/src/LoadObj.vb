@@ -106,19 +106,26 @@ Public Class LoadObj
 
         ' An empty string means success. Any other value is the error text shown to the user.
         chyba = kontrXml.VolejPohodu(objs, path, UziNam, UziPas, False)
+        e.Result = chyba
         If Not chyba = "" Then
             MessageBox.Show("Nahlášena chyba: " & chyba, "Chyba", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            ' Returning here still raises RunWorkerCompleted, because DoWork ends normally. Stock
-            ' and order processing then go on with whatever response file is on disk.
+            ' Returning here still raises RunWorkerCompleted, because DoWork ends normally. It
+            ' finds the error in e.Result and stops the load there.
             Return
         End If
     End Sub
 
     ''' <summary>
-    ''' Runs after DoWork ends, whether the call succeeded or not.
+    ''' Runs after DoWork ends, whether the call succeeded or not. After a reported error the
+    ''' orders are not processed and the main form is given back to the user.
     ''' </summary>
     Private Sub BGW2_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BGW2.RunWorkerCompleted
         Progress.Hide()
+        If e.Error Is Nothing AndAlso Not e.Result = "" Then
+            Hlavni.Enabled = True
+            Hlavni.Activate()
+            Return
+        End If
         If automat Then
             fileWork.WriteToLog(IO.Directory.GetCurrentDirectory & "\" & Application.ProductName & ".log", "Ukončeno načítání objednávek.")
             fileWork.WriteToLog(IO.Directory.GetCurrentDirectory & "\" & Application.ProductName & ".log", "Zahájeno načítání zásob.")

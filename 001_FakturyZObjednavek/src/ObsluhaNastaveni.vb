@@ -184,7 +184,6 @@ Public Class ObsluhaNastaveni
             Else
                 fileName = fullPath.Substring(fullPath.LastIndexOf(Path.DirectorySeparatorChar) + 1)
             End If
-            Dim wClient As New WebClient
             returnPath = Directory.GetCurrentDirectory & "\xml\" & fileName
             ' The check looks for ".xml" anywhere in the path, so a download is always stored with
             ' an xml extension. A link ending in orders.csv is saved as orders.csv.xml, which
@@ -195,7 +194,9 @@ Public Class ObsluhaNastaveni
             ' An older copy is removed first, so a failed download cannot leave stale data to be
             ' read.
             If File.Exists(returnPath) Then File.Delete(returnPath)
-            wClient.DownloadFile(fullPath, returnPath)
+            Using wClient As New WebClient
+                wClient.DownloadFile(fullPath, returnPath)
+            End Using
         Catch ex As System.Net.HttpListenerException
             MessageBox.Show("Nahlášena chyba: " + fullPath + " - " + ex.Message, "Chyba", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As WebException
@@ -273,14 +274,16 @@ Public Class ObsluhaNastaveni
                                 ' wins.
                                 Do While reader.Read
                                     If reader.NodeType = XmlNodeType.Element Then
+                                        ' An empty element such as <cislo/> has no end tag, so
+                                        ' its flag stays off.
                                         If reader.Name.ToLower = cisloobj Then
-                                            readCis = True
+                                            readCis = Not reader.IsEmptyElement
                                         End If
                                         If reader.Name.ToLower = datumobj Then
-                                            readDat = True
+                                            readDat = Not reader.IsEmptyElement
                                         End If
                                         If reader.Name.ToLower = typobj Then
-                                            readTyp = True
+                                            readTyp = Not reader.IsEmptyElement
                                         End If
                                     End If
                                     If reader.NodeType = XmlNodeType.Text Or reader.NodeType = XmlNodeType.CDATA Then
@@ -325,13 +328,14 @@ Public Class ObsluhaNastaveni
                 ' This sorts the caller's list in place by the numeric form of each date. The
                 ' first item then holds the earliest date and the last item the latest.
                 listObj.Sort(Function(x, y) zalnoviaDate.Dej_dat_cis(x.datObj).CompareTo(zalnoviaDate.Dej_dat_cis(y.datObj)))
+                Dim d As Date
                 If Not listObj.Item(0).datObj.Equals(String.Empty) Then
-                    ' Only 10-character dates, such as dd.mm.yyyy, are applied. Other lengths
-                    ' leave the range unchanged.
-                    If listObj.Item(0).datObj.Length = 10 Then Date.TryParse(listObj.Item(0).datObj, .DTOd.Value)
+                    ' Only 10-character dates, such as dd.mm.yyyy, that parse in the current
+                    ' culture are applied. Other dates leave the range unchanged.
+                    If listObj.Item(0).datObj.Length = 10 AndAlso Date.TryParse(listObj.Item(0).datObj, d) Then .DTOd.Value = d
                 End If
                 If Not listObj.Item(listObj.Count - 1).datObj.Equals(String.Empty) Then
-                    If listObj.Item(listObj.Count - 1).datObj.Length = 10 Then Date.TryParse(listObj.Item(listObj.Count - 1).datObj, .DTDo.Value)
+                    If listObj.Item(listObj.Count - 1).datObj.Length = 10 AndAlso Date.TryParse(listObj.Item(listObj.Count - 1).datObj, d) Then .DTDo.Value = d
                 End If
                 .ChBVse.Checked = False
                 .SetVse()

@@ -169,25 +169,27 @@ Public Class PJComboBox
         ' Parent is Nothing until the box is added to a container, and messages arrive before
         ' that, so the shadow is skipped then.
         If IsNothing(p) = False Then
-            Dim bgrBrush = New SolidBrush(p.BackColor)
+            ' The brushes, the path and the Graphics hold GDI handles, so each message frees them.
+            Using bgrBrush = New SolidBrush(p.BackColor), g As Graphics = p.CreateGraphics()
 
 
-            ' Clears the shadow area with the parent's colour first. The gradient is
-            ' semi-transparent and would darken with each repeat.
-            p.CreateGraphics().FillRectangle(
+                ' Clears the shadow area with the parent's colour first. The gradient is
+                ' semi-transparent and would darken with each repeat.
+                g.FillRectangle(
                                              bgrBrush,
                                              New Rectangle(
                                              GetX(Me.Location.x),
                                              GetY(Me.Location.y),
                                              GetWidtg(Me.Width),
                                              GetHeight(Me.Height)))
-            'Barva stinu'
-            Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
-            Dim br2 As New Point(GetX(Me.Location.x) + GetHeight(Me.Height), GetY(Me.Location.y) + GetWidtg(Me.Width))
-            Dim br = GetGradientBrush(br1, br2)
-            'Kresleni stinu'
-            Dim gp = GetGPShadow()
-            p.CreateGraphics().FillPath(br, gp)
+                'Barva stinu'
+                Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
+                Dim br2 As New Point(GetX(Me.Location.x) + GetWidtg(Me.Width), GetY(Me.Location.y) + GetHeight(Me.Height))
+                'Kresleni stinu'
+                Using br = GetGradientBrush(br1, br2), gp = GetGPShadow()
+                    g.FillPath(br, gp)
+                End Using
+            End Using
         End If
 
     End Sub
@@ -218,7 +220,9 @@ Public Class PJComboBox
                     g.DrawLine(p, Me.Width - buttonWidth - delta, 0, Me.Width - buttonWidth - delta, Me.Height)
                     ' Tints the button area with the button colour at alpha 100, so the native
                     ' button stays visible underneath.
-                    g.FillRectangle(New SolidBrush(Color.FromArgb(100, _buttonColor)), New Rectangle(Me.Width - buttonWidth - 1, 1, buttonWidth, Me.Height - 2))
+                    Using b As New SolidBrush(Color.FromArgb(100, _buttonColor))
+                        g.FillRectangle(b, New Rectangle(Me.Width - buttonWidth - 1, 1, buttonWidth, Me.Height - 2))
+                    End Using
                 End Using
             End Using
         End If

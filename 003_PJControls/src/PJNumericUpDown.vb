@@ -122,8 +122,9 @@ Public Class PJNumericUpDown
         NakreslitOkraj(sender, e.Graphics)
     End Sub
     Private Sub Bt_Click(sender As Object, e As EventArgs)
-        ' Empty text counts as 0 before the implicit conversion to Double.
-        If t.Text.Equals(String.Empty) Then t.Text = "0"
+        ' Empty text, a lone "-" or other text that does not convert counts as 0 before the
+        ' implicit conversion to Double.
+        If Not IsNumeric(t.Text) Then t.Text = "0"
         Dim val As Double = t.Text
         val += 1
         ' Setting t.Text runs T_TextChanged, which raises the value to MinValue when it falls
@@ -132,7 +133,7 @@ Public Class PJNumericUpDown
     End Sub
 
     Private Sub Bd_Click(sender As Object, e As EventArgs)
-        If t.Text.Equals(String.Empty) Then t.Text = "0"
+        If Not IsNumeric(t.Text) Then t.Text = "0"
         Dim val As Double = t.Text
         val -= 1
         t.Text = val
@@ -219,9 +220,9 @@ Public Class PJNumericUpDown
         Set(value As Integer)
             _minValue = value
 
-            ' Compares the text as a number. Raising it here also runs T_TextChanged and
-            ' ValueChanged.
-            If t.Text < _minValue Then t.Text = _minValue
+            ' Compares the text as a number; text that does not convert, such as a lone "-", is
+            ' left as it is. Raising it here also runs T_TextChanged and ValueChanged.
+            If IsNumeric(t.Text) AndAlso t.Text < _minValue Then t.Text = _minValue
 
             Me.Refresh()
         End Set
@@ -233,6 +234,9 @@ Public Class PJNumericUpDown
         End Get
         Set(value As Integer)
             _paddingLeft = value
+            ' Lays the text box out as the constructor does, so its right edge stays put.
+            t.Left = _paddingLeft
+            t.Width = Me.Width - (CInt(Me.Width / 4) + 5 + _paddingLeft)
             Me.Refresh()
         End Set
     End Property
@@ -364,24 +368,26 @@ Public Class PJNumericUpDown
 
         Dim r As Point = sender.Location
         Dim p As Control = sender.Parent
-        Dim bgrBrush = New SolidBrush(p.BackColor)
+        ' The brushes, the path and the Graphics hold GDI handles, so each paint frees them.
+        Using bgrBrush = New SolidBrush(p.BackColor), g As Graphics = p.CreateGraphics()
 
-        ' Clears the shadow box with the parent's colour first. The gradient is semi-transparent
-        ' and would darken with each repaint.
-        p.CreateGraphics().FillRectangle(
+            ' Clears the shadow box with the parent's colour first. The gradient is semi-transparent
+            ' and would darken with each repaint.
+            g.FillRectangle(
                                              bgrBrush,
                                              New Rectangle(
                                              GetX(Me.Location.x),
                                              GetY(Me.Location.y),
                                              GetWidth(sender.Width),
                                              GetHeight(sender.Height)))
-        'Barva stinu'
-        Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
-        Dim br2 As New Point(GetX(Me.Location.x) + GetHeight(sender.Height), GetY(Me.Location.y) + GetWidth(sender.Width))
-        Dim br = GetGradientBrush(br1, br2)
-        'Kresleni stinu'
-        Dim gp = GetGPShadow(sender)
-        p.CreateGraphics().FillPath(br, gp)
+            'Barva stinu'
+            Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
+            Dim br2 As New Point(GetX(Me.Location.x) + GetWidth(sender.Width), GetY(Me.Location.y) + GetHeight(sender.Height))
+            'Kresleni stinu'
+            Using br = GetGradientBrush(br1, br2), gp = GetGPShadow(sender)
+                g.FillPath(br, gp)
+            End Using
+        End Using
     End Sub
 
     ''' <summary>

@@ -160,25 +160,27 @@ Public Class PJTextBox
     Private Sub PridatStin()
         Dim r As Point = Me.Location
         Dim p As Control = Me.Parent
-        Dim bgrBrush = New SolidBrush(p.BackColor)
+        ' The brushes, the path and the Graphics hold GDI handles, so each call frees them.
+        Using bgrBrush = New SolidBrush(p.BackColor), g As Graphics = p.CreateGraphics()
 
 
-        ' The background fill comes first so that repeated semi-transparent shadows do not build
-        ' up darker.
-        p.CreateGraphics().FillRectangle(
+            ' The background fill comes first so that repeated semi-transparent shadows do not build
+            ' up darker.
+            g.FillRectangle(
                                              bgrBrush,
                                              New Rectangle(
                                              GetX(Me.Location.x),
                                              GetY(Me.Location.y),
                                              GetWidtg(Me.Width),
                                              GetHeight(Me.Height)))
-        'Barva stinu'
-        Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
-        Dim br2 As New Point(GetX(Me.Location.x) + GetHeight(Me.Height), GetY(Me.Location.y) + GetWidtg(Me.Width))
-        Dim br = GetGradientBrush(br1, br2)
-        'Kresleni stinu'
-        Dim gp = GetGPShadow()
-        p.CreateGraphics().FillPath(br, gp)
+            'Barva stinu'
+            Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
+            Dim br2 As New Point(GetX(Me.Location.x) + GetWidtg(Me.Width), GetY(Me.Location.y) + GetHeight(Me.Height))
+            'Kresleni stinu'
+            Using br = GetGradientBrush(br1, br2), gp = GetGPShadow()
+                g.FillPath(br, gp)
+            End Using
+        End Using
     End Sub
 
 #End Region
