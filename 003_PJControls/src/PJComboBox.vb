@@ -113,7 +113,7 @@ Public Class PJComboBox
                                              Color.FromArgb(80, Color.Black))
     End Function
 
-    Private Function GetWidtg(ByVal w As Integer) As Integer
+    Private Function GetWidth(ByVal w As Integer) As Integer
         If _shadow Then
             w += _startShadow + _endShadow
         End If
@@ -146,10 +146,10 @@ Public Class PJComboBox
     ''' coordinates.
     ''' </summary>
     Private Function GetGPShadow() As GraphicsPath
-        Dim w As Integer = GetWidtg(Me.Width)
+        Dim w As Integer = GetWidth(Me.Width)
         Dim h As Integer = GetHeight(Me.Height)
-        Dim x As Integer = GetX(Me.Location.x)
-        Dim y As Integer = GetY(Me.Location.y)
+        Dim x As Integer = GetX(Me.Location.X)
+        Dim y As Integer = GetY(Me.Location.Y)
         Dim s As Integer = _radius
         Dim gp As New GraphicsPath()
         gp.StartFigure()
@@ -163,7 +163,6 @@ Public Class PJComboBox
 
 
     Private Sub PridatStin()
-        Dim r As Point = Me.Location
         Dim p As Control = Me.Parent
 
         ' Parent is Nothing until the box is added to a container, and messages arrive before
@@ -178,13 +177,13 @@ Public Class PJComboBox
                 g.FillRectangle(
                                              bgrBrush,
                                              New Rectangle(
-                                             GetX(Me.Location.x),
-                                             GetY(Me.Location.y),
-                                             GetWidtg(Me.Width),
+                                             GetX(Me.Location.X),
+                                             GetY(Me.Location.Y),
+                                             GetWidth(Me.Width),
                                              GetHeight(Me.Height)))
                 'Barva stinu'
-                Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
-                Dim br2 As New Point(GetX(Me.Location.x) + GetWidtg(Me.Width), GetY(Me.Location.y) + GetHeight(Me.Height))
+                Dim br1 As New Point(GetX(Me.Location.X), GetY(Me.Location.Y))
+                Dim br2 As New Point(GetX(Me.Location.X) + GetWidth(Me.Width), GetY(Me.Location.Y) + GetHeight(Me.Height))
                 'Kresleni stinu'
                 Using br = GetGradientBrush(br1, br2), gp = GetGPShadow()
                     g.FillPath(br, gp)

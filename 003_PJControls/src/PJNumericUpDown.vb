@@ -366,7 +366,6 @@ Public Class PJNumericUpDown
     ''' </summary>
     Private Sub PridatStin(sender As Object)
 
-        Dim r As Point = sender.Location
         Dim p As Control = sender.Parent
         ' The brushes, the path and the Graphics hold GDI handles, so each paint frees them.
         Using bgrBrush = New SolidBrush(p.BackColor), g As Graphics = p.CreateGraphics()
@@ -376,13 +375,13 @@ Public Class PJNumericUpDown
             g.FillRectangle(
                                              bgrBrush,
                                              New Rectangle(
-                                             GetX(Me.Location.x),
-                                             GetY(Me.Location.y),
+                                             GetX(Me.Location.X),
+                                             GetY(Me.Location.Y),
                                              GetWidth(sender.Width),
                                              GetHeight(sender.Height)))
             'Barva stinu'
-            Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
-            Dim br2 As New Point(GetX(Me.Location.x) + GetWidth(sender.Width), GetY(Me.Location.y) + GetHeight(sender.Height))
+            Dim br1 As New Point(GetX(Me.Location.X), GetY(Me.Location.Y))
+            Dim br2 As New Point(GetX(Me.Location.X) + GetWidth(sender.Width), GetY(Me.Location.Y) + GetHeight(sender.Height))
             'Kresleni stinu'
             Using br = GetGradientBrush(br1, br2), gp = GetGPShadow(sender)
                 g.FillPath(br, gp)

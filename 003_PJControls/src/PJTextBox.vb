@@ -106,7 +106,7 @@ Public Class PJTextBox
     ''' Adds the left and right shadow widths only when Shadow is on. GetX and GetY move the box
     ''' left and up by the start and top amounts.
     ''' </summary>
-    Private Function GetWidtg(ByVal w As Integer) As Integer
+    Private Function GetWidth(ByVal w As Integer) As Integer
         If _shadow Then
             w += _startShadow + _endShadow
         End If
@@ -139,10 +139,10 @@ Public Class PJTextBox
     ''' coordinates around this control.
     ''' </summary>
     Private Function GetGPShadow() As GraphicsPath
-        Dim w As Integer = GetWidtg(Me.Width)
+        Dim w As Integer = GetWidth(Me.Width)
         Dim h As Integer = GetHeight(Me.Height)
-        Dim x As Integer = GetX(Me.Location.x)
-        Dim y As Integer = GetY(Me.Location.y)
+        Dim x As Integer = GetX(Me.Location.X)
+        Dim y As Integer = GetY(Me.Location.Y)
         Dim s As Integer = _radius
         Dim gp As New GraphicsPath()
         gp.StartFigure()
@@ -158,7 +158,6 @@ Public Class PJTextBox
     ''' Needs Parent to be set, because it reads the parent's back colour and draws on its surface.
     ''' </summary>
     Private Sub PridatStin()
-        Dim r As Point = Me.Location
         Dim p As Control = Me.Parent
         ' The brushes, the path and the Graphics hold GDI handles, so each call frees them.
         Using bgrBrush = New SolidBrush(p.BackColor), g As Graphics = p.CreateGraphics()
@@ -169,13 +168,13 @@ Public Class PJTextBox
             g.FillRectangle(
                                              bgrBrush,
                                              New Rectangle(
-                                             GetX(Me.Location.x),
-                                             GetY(Me.Location.y),
-                                             GetWidtg(Me.Width),
+                                             GetX(Me.Location.X),
+                                             GetY(Me.Location.Y),
+                                             GetWidth(Me.Width),
                                              GetHeight(Me.Height)))
             'Barva stinu'
-            Dim br1 As New Point(GetX(Me.Location.x), GetY(Me.Location.y))
-            Dim br2 As New Point(GetX(Me.Location.x) + GetWidtg(Me.Width), GetY(Me.Location.y) + GetHeight(Me.Height))
+            Dim br1 As New Point(GetX(Me.Location.X), GetY(Me.Location.Y))
+            Dim br2 As New Point(GetX(Me.Location.X) + GetWidth(Me.Width), GetY(Me.Location.Y) + GetHeight(Me.Height))
             'Kresleni stinu'
             Using br = GetGradientBrush(br1, br2), gp = GetGPShadow()
                 g.FillPath(br, gp)
