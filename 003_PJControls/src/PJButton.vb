@@ -170,7 +170,7 @@ Public Class PJButton
             End Using
             'Barva stinu'
             Dim br1 As New Point(GetX(Me.Location.X), GetY(Me.Location.Y))
-            Dim br2 As New Point(GetX(Me.Location.X) + GetHeight(Me.Height), GetY(Me.Location.Y) + GetWidth(Me.Width))
+            Dim br2 As New Point(GetX(Me.Location.X) + GetWidth(Me.Width), GetY(Me.Location.Y) + GetHeight(Me.Height))
             'Kresleni stinu'
             Using br = GetGradientBrush(br1, br2)
                 g.FillPath(br, GetGPShadow())
