@@ -18,13 +18,13 @@ Public Class ExportFaktur
     Private Function IsSestava(listObj As List(Of Hlavni.RowObj), listSest As List(Of Konstanty.RowSestav), cisObj As String) As Boolean
 
         'ZÍSKÁNÍ ID SESTAVY
-        For Each VylozZSL As Hlavni.RowObj In listObj
-            If cisObj.Equals(VylozZSL.cisObj) Then
+        For Each objednavka As Hlavni.RowObj In listObj
+            If cisObj.Equals(objednavka.cisObj) Then
                 For Each Sestava As Konstanty.RowSestav In listSest
                     ' VB evaluates And and AndAlso left to right at the same level. IsNumeric
                     ' must stay before CDbl so a non-numeric IdSest never reaches the
                     ' conversion.
-                    If VylozZSL.typObj.Equals(Sestava.TypDokl) And Not Sestava.IdSest.Equals(String.Empty) AndAlso IsNumeric(Sestava.IdSest) AndAlso CDbl(Sestava.IdSest) > 0 Then
+                    If objednavka.typObj.Equals(Sestava.TypDokl) And Not Sestava.IdSest.Equals(String.Empty) AndAlso IsNumeric(Sestava.IdSest) AndAlso CDbl(Sestava.IdSest) > 0 Then
                         Return True
                     End If
                 Next
@@ -49,10 +49,10 @@ Public Class ExportFaktur
     Public Function IsSestavaRegEu(listObj As List(Of Hlavni.RowObj), listSest As List(Of Konstanty.RowSestav), cisObj As String) As Boolean
 
         'ZÍSKÁNÍ ID SESTAVY
-        For Each VylozZSL As Hlavni.RowObj In listObj
-            If cisObj.Equals(VylozZSL.cisObj) Then
+        For Each objednavka As Hlavni.RowObj In listObj
+            If cisObj.Equals(objednavka.cisObj) Then
                 For Each Sestava As Konstanty.RowSestav In listSest
-                    If VylozZSL.typObj.Equals(Sestava.TypDokl) And Not Sestava.DicEu.Equals(String.Empty) Then
+                    If objednavka.typObj.Equals(Sestava.TypDokl) And Not Sestava.DicEu.Equals(String.Empty) Then
                         Return True
                     End If
                 Next
@@ -70,10 +70,10 @@ Public Class ExportFaktur
     Public Function IsNotSestavaRegEuAndMoss(listObj As List(Of Hlavni.RowObj), listSest As List(Of Konstanty.RowSestav), cisObj As String, moss As String, mossDukazP As String) As Boolean
 
         'ZÍSKÁNÍ ID SESTAVY
-        For Each VylozZSL As Hlavni.RowObj In listObj
-            If cisObj.Equals(VylozZSL.cisObj) Then
+        For Each objednavka As Hlavni.RowObj In listObj
+            If cisObj.Equals(objednavka.cisObj) Then
                 For Each Sestava As Konstanty.RowSestav In listSest
-                    If VylozZSL.typObj.Equals(Sestava.TypDokl) And Sestava.DicEu.Equals(String.Empty) And (Not moss.Equals(String.Empty) Or Not mossDukazP.Equals(String.Empty)) Then
+                    If objednavka.typObj.Equals(Sestava.TypDokl) And Sestava.DicEu.Equals(String.Empty) And (Not moss.Equals(String.Empty) Or Not mossDukazP.Equals(String.Empty)) Then
                         Return True
                     End If
                 Next
@@ -87,13 +87,13 @@ Public Class ExportFaktur
     Private Function IsSestavaNezaokr(listObj As List(Of Hlavni.RowObj), listSest As List(Of Konstanty.RowSestav), cisObj As String) As Boolean
 
         'ZÍSKÁNÍ ID SESTAVY
-        For Each VylozZSL As Hlavni.RowObj In listObj
-            If cisObj.Equals(VylozZSL.cisObj) Then
+        For Each objednavka As Hlavni.RowObj In listObj
+            If cisObj.Equals(objednavka.cisObj) Then
                 For Each Sestava As Konstanty.RowSestav In listSest
                     ' Only sestavy with a non-empty DicEu are considered here. The first one
                     ' matching the order type decides, and a Nezaokr value that does not parse
                     ' as Boolean leaves the result False.
-                    If VylozZSL.typObj.Equals(Sestava.TypDokl) And Not Sestava.DicEu.Equals(String.Empty) Then
+                    If objednavka.typObj.Equals(Sestava.TypDokl) And Not Sestava.DicEu.Equals(String.Empty) Then
 
                         Dim nezaokr As Boolean = False
 
@@ -115,10 +115,10 @@ Public Class ExportFaktur
     Private Function GetIdSest(listObj As List(Of Hlavni.RowObj), listSest As List(Of Konstanty.RowSestav), cisObj As String) As String
 
         'ZÍSKÁNÍ ID SESTAVY
-        For Each VylozZSL As Hlavni.RowObj In listObj
-            If cisObj.Equals(VylozZSL.cisObj) Then
+        For Each objednavka As Hlavni.RowObj In listObj
+            If cisObj.Equals(objednavka.cisObj) Then
                 For Each Sestava As Konstanty.RowSestav In listSest
-                    If VylozZSL.typObj.Equals(Sestava.TypDokl) And Not Sestava.IdSest.Equals(String.Empty) AndAlso IsNumeric(Sestava.IdSest) AndAlso CDbl(Sestava.IdSest) > 0 Then
+                    If objednavka.typObj.Equals(Sestava.TypDokl) And Not Sestava.IdSest.Equals(String.Empty) AndAlso IsNumeric(Sestava.IdSest) AndAlso CDbl(Sestava.IdSest) > 0 Then
                         Return Sestava.IdSest
                     End If
                 Next
@@ -142,10 +142,10 @@ Public Class ExportFaktur
     Public Function GetDicEuSest(listObj As List(Of Hlavni.RowObj), listSest As List(Of Konstanty.RowSestav), cisObj As String) As String
 
         'ZÍSKÁNÍ ID SESTAVY
-        For Each VylozZSL As Hlavni.RowObj In listObj
-            If cisObj.Equals(VylozZSL.cisObj) Then
+        For Each objednavka As Hlavni.RowObj In listObj
+            If cisObj.Equals(objednavka.cisObj) Then
                 For Each Sestava As Konstanty.RowSestav In listSest
-                    If VylozZSL.typObj.Equals(Sestava.TypDokl) And Not Sestava.DicEu.Equals(String.Empty) Then
+                    If objednavka.typObj.Equals(Sestava.TypDokl) And Not Sestava.DicEu.Equals(String.Empty) Then
                         Return Sestava.DicEu
                     End If
                 Next
@@ -175,11 +175,10 @@ Public Class ExportFaktur
         Try
             Using reader As New IO.StreamReader(file_name)
                 While Not reader.EndOfStream
-                    Dim BankaRadek1 As New PJK.DataBankUctu.Row
-                    BankaRadek1 = dBanka.GetRow(reader.ReadLine)
+                    Dim bankaRadek As PJK.DataBankUctu.Row = dBanka.GetRow(reader.ReadLine)
 
-                    If BankaRadek1.CisloUctu.Equals(cisloUctu) And BankaRadek1.Banka.Equals(bankaUctu) Then
-                        id_b_ucet = BankaRadek1.Id
+                    If bankaRadek.CisloUctu.Equals(cisloUctu) And bankaRadek.Banka.Equals(bankaUctu) Then
+                        id_b_ucet = bankaRadek.Id
                     End If
                 End While
             End Using
@@ -196,14 +195,14 @@ Public Class ExportFaktur
     ''' </summary>
     Function GetIdUcetBank(listObj As List(Of Hlavni.RowObj), listSest As List(Of Konstanty.RowSestav), cisObj As String) As String
 
-        For Each VylozZSL As Hlavni.RowObj In listObj
-            If cisObj.Equals(VylozZSL.cisObj) Then
+        For Each objednavka As Hlavni.RowObj In listObj
+            If cisObj.Equals(objednavka.cisObj) Then
                 Dim cisloBankovnihoUctu As String = ""
                 For Each Sestava As Konstanty.RowSestav In listSest
                     ' The loop does not exit on a match, so the last sestava with the matching
                     ' type decides. If that one has an empty account, no account id is
                     ' returned for this order row.
-                    If VylozZSL.typObj.Equals(Sestava.TypDokl) Then
+                    If objednavka.typObj.Equals(Sestava.TypDokl) Then
                         cisloBankovnihoUctu = Sestava.CisloBankUctu
                     End If
                 Next
@@ -247,11 +246,9 @@ Public Class ExportFaktur
             Dim RBBox As String = e.Argument(14)
             Dim TBBox As String = e.Argument(15)
 
-            Dim ListSestav As New List(Of Konstanty.RowSestav)
-            ListSestav = CisSestF.Dej_list_sestav()
+            Dim ListSestav As List(Of Konstanty.RowSestav) = CisSestF.Dej_list_sestav()
 
-            Dim IdVylozZSL As New List(Of Hlavni.RowObj)
-            IdVylozZSL = e.Argument(16)
+            Dim listObj As List(Of Hlavni.RowObj) = e.Argument(16)
             Dim ChBPrint As Boolean = e.Argument(17)
             Dim ChBIntCisObj As Boolean = e.Argument(18)
             Dim TBVPjcrImport As String = e.Argument(19)
@@ -286,8 +283,6 @@ Public Class ExportFaktur
                 If RBBox = "ZalFak" Then
                     writer.WriteAttributeString("id", "Imp_zal_fak")
                 End If
-
-                ' ============================ tady by mel byt vyvolavajici for pro pocet objednavek
 
                 For PocetObjednavek As Integer = 0 To pocetRadku
                     ' Only rows whose invoicing column holds exactly "Ano" produce an invoice.
@@ -382,16 +377,16 @@ Public Class ExportFaktur
                         ' ChBIntCisObj selects which grid column is matched against
                         ' RowObj.cisObj for all sestava lookups below. It is independent of
                         ' ChBIntCObjVS, which only affects the text and the variable symbol.
-                        Dim doubleCisObj As String = ""
+                        Dim cisloObj As String = ""
 
                         If ChBIntCisObj Then
-                            doubleCisObj = radkyObj(IntCObj, PocetObjednavek)
+                            cisloObj = radkyObj(IntCObj, PocetObjednavek)
                         Else
-                            doubleCisObj = radkyObj(CisObj, PocetObjednavek)
+                            cisloObj = radkyObj(CisObj, PocetObjednavek)
                         End If
 
 
-                        If IsSestavaRegEu(IdVylozZSL, ListSestav, doubleCisObj) Then
+                        If IsSestavaRegEu(listObj, ListSestav, cisloObj) Then
 
                             Dim hasMoss As Boolean = False
                             ' Within the EU branch, a filled MOSS or MOSS evidence column sets
@@ -429,7 +424,7 @@ Public Class ExportFaktur
                                 writer.WriteEndElement()
                             End If
 
-                            Dim dic As String = GetDicEuSest(IdVylozZSL, ListSestav, doubleCisObj)
+                            Dim dic As String = GetDicEuSest(listObj, ListSestav, cisloObj)
                             If Not dic.Equals(String.Empty) And Not hasMoss Then
                                 writer.WriteStartElement("inv", "regVATinEU", Nothing)
                                 writer.WriteStartElement("typ", "ids", Nothing)
@@ -446,7 +441,7 @@ Public Class ExportFaktur
 
                         End If
 
-                        Dim idBankUct As String = GetIdUcetBank(IdVylozZSL, ListSestav, doubleCisObj)
+                        Dim idBankUct As String = GetIdUcetBank(listObj, ListSestav, cisloObj)
                         If Not idBankUct.Equals(String.Empty) Then
                             writer.WriteStartElement("inv", "account", Nothing)
                             writer.WriteStartElement("typ", "id", Nothing)
@@ -463,7 +458,7 @@ Public Class ExportFaktur
 
                         ' The "none" rounding value is applied only for sestavy that have an
                         ' EU VAT number and Nezaokr set to True.
-                        If IsSestavaNezaokr(IdVylozZSL, ListSestav, doubleCisObj) Then
+                        If IsSestavaNezaokr(listObj, ListSestav, cisloObj) Then
                             writer.WriteStartElement("inv", "roundingDocument", Nothing)
                             writer.WriteValue("none")
                             writer.WriteEndElement()
@@ -498,12 +493,12 @@ Public Class ExportFaktur
                         If ChBPrint = True Then
                             ' The report id comes from GetIdSest, using the same lookup rules
                             ' as IsSestava.
-                            If IsSestava(IdVylozZSL, ListSestav, doubleCisObj) Then 'issestava?
+                            If IsSestava(listObj, ListSestav, cisloObj) Then
                                 writer.WriteStartElement("inv", "print", Nothing)
                                 writer.WriteStartElement("prn", "printerSettings", Nothing)
                                 writer.WriteStartElement("prn", "report", Nothing)
                                 writer.WriteStartElement("prn", "id", Nothing)
-                                writer.WriteValue(GetIdSest(IdVylozZSL, ListSestav, doubleCisObj))
+                                writer.WriteValue(GetIdSest(listObj, ListSestav, cisloObj))
                                 writer.WriteEndElement()
                                 writer.WriteEndElement()
                                 writer.WriteEndElement()
@@ -569,8 +564,8 @@ Public Class ExportFaktur
             ' The button is disabled before reloading, because the rows it acts on are about
             ' to be replaced.
             Hlavni.BDetailObj.Enabled = False
-            Dim correct As New LoadObj
-            correct.NactiObjednavkyFirmy(automat, True)
+            Dim objLoad As New LoadObj
+            objLoad.NactiObjednavkyFirmy(automat, True)
 
         End If
 
@@ -593,15 +588,14 @@ Public Class ExportFaktur
 
                 Progress.ShowIn(ProgressBarStyle.Marquee, "Odeslání dat", "Odeslání dokladu do sw Pohoda.", "", "")
 
-                Dim obj As Object = Hlavni.GVData
                 ' The array is indexed (column, row), matching the column indices in slots 7
                 ' to 13 and 20 to 21. The worker reads only this copy and never touches the
                 ' grid.
-                Dim radkyObj(obj.Columns.Count - 1, obj.rows.Count - 1) As String
+                Dim radkyObj(.GVData.Columns.Count - 1, .GVData.Rows.Count - 1) As String
 
-                For radek As Object = 0 To obj.rows.Count - 1
-                    For pole As Object = 0 To obj.Columns.Count - 1
-                        radkyObj(pole, radek) = obj.item(pole, radek).value
+                For radek As Integer = 0 To .GVData.Rows.Count - 1
+                    For pole As Integer = 0 To .GVData.Columns.Count - 1
+                        radkyObj(pole, radek) = .GVData.Item(pole, radek).Value
                     Next
                 Next
 

@@ -1,10 +1,9 @@
 Public Class Help
 
     ''' <summary>
-    ''' Sub Help is an ordinary method, not a constructor, so the tooltips appear only after it is
-    ''' called explicitly, and only once the controls of Hlavni exist.
+    ''' The tooltips appear only after this is called, and only once the controls of Hlavni exist.
     ''' </summary>
-    Sub Help()
+    Sub Napoveda()
         ' Each call attaches the texts through a new ToolTip instance created here.
         Dim ToolTip1 As New ToolTip()
 

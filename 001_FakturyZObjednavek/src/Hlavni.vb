@@ -119,7 +119,7 @@ Public Class Hlavni
 
         ''Help pro Editaci
         Dim objHelp = New Help
-        objHelp.Help()
+        objHelp.Napoveda()
 
 
         ''Kontrola adresaru
@@ -140,11 +140,9 @@ Public Class Hlavni
         With GVData
 
             .Columns.Add("idObj", "Id obj.")
-            ' VB names are case-insensitive, so this sets the IdObj property; the next assignment
-            ' sets CisObj.
-            idObj = 0
+            IdObj = 0
             .Columns.Add("cisObj", "Číslo obj.")
-            cisObj = 1
+            CisObj = 1
             .Columns.Add("intCObj", "Interní č.obj.")
             IntCObj = 2
             .Columns.Add("vyst", "Vystaveno")
@@ -318,8 +316,7 @@ Public Class Hlavni
 
         ''kontrolni sestava
         Dim objSest = New CisSestavyFunkce
-        Dim listSestav As New List(Of Konstanty.RowSestav)
-        listSestav = objSest.Dej_list_sestav
+        Dim listSestav As List(Of Konstanty.RowSestav) = objSest.Dej_list_sestav
 
         Dim jeFak As Boolean = False
         Dim varChybInt As Boolean = False
@@ -585,8 +582,7 @@ Public Class Hlavni
 
         Me.Enabled = False
         ' Hands the connection details to the report list window.
-        Dim strt As New Konstanty.RowPohoda(PathPohoda, IcZak, Database, NameUziv, PassUziv)
-        CisSestavy.ShowIn(strt)
+        CisSestavy.ShowIn(New Konstanty.RowPohoda(PathPohoda, IcZak, Database, NameUziv, PassUziv))
 
         Me.Enabled = True
         Me.Activate()
@@ -665,7 +661,7 @@ Public Class Hlavni
                 Next
 
                 Dim lvc As New LVColor
-                lvc.LVColor(GVData, idObj, KFak, Vyr)
+                lvc.LVColor(GVData, IdObj, KFak, Vyr)
 
             End With
 

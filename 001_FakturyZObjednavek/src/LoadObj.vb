@@ -92,7 +92,7 @@ Public Class LoadObj
             write.WriteValue(Dtod)
             write.WriteEndElement()
             write.WriteStartElement("ftr", "dateTill", Nothing)
-            write.WriteValue(e.Argument(6))
+            write.WriteValue(Dtdo)
             write.WriteEndElement()
             write.WriteEndElement()
             write.WriteEndElement()
@@ -192,8 +192,6 @@ Public Class LoadObj
         If IO.File.Exists(IO.Directory.GetCurrentDirectory & "\xml\response\" & objs & ".xml") Then
             Using read As XmlReader = XmlReader.Create(IO.Directory.GetCurrentDirectory & "\xml\response\" & objs & ".xml")
 
-                Dim data As New ListViewItem
-
                 ' Each flag is True between the start and end tag of the element it stands for.
                 ' Text nodes are then assigned according to which flags are set at that moment.
                 Dim dataId As Boolean = False
@@ -201,8 +199,8 @@ Public Class LoadObj
                 Dim PartnerIdentity As Boolean = False
                 Dim DataCompanyId As Boolean = False
                 Dim DataCompany As Boolean = False
-                Dim Date1 As Boolean = False
-                Dim Date2 As Boolean = False
+                Dim OrderDate As Boolean = False
+                Dim DateTo As Boolean = False
                 Dim SummaryOrd As Boolean = False
                 Dim PriceNone As Boolean = False
                 Dim PriceLowSum As Boolean = False
@@ -223,9 +221,9 @@ Public Class LoadObj
                 Dim OrderItem As Boolean = False
                 Dim Text As Boolean = False
                 Dim Quantity As Boolean = False
-                Dim PriceSum2 As Boolean = False
-                Dim Stockitem As Boolean = False
-                Dim Id2 As Boolean = False
+                Dim ItemPriceSum As Boolean = False
+                Dim StockItem As Boolean = False
+                Dim StockItemId As Boolean = False
 
                 Dim id_obj = ""
                 Dim num_req = ""
@@ -249,8 +247,6 @@ Public Class LoadObj
                 Dim pol_mnoz = ""
                 Dim pol_mnoz_jedn = ""
                 Dim pol_typ_kar = ""
-
-                Dim txt_pohl = Hlavni
 
                 ' Relative path, so it depends on the current directory. The file is overwritten
                 ' on every load and gets one line per order item.
@@ -322,13 +318,11 @@ Public Class LoadObj
                             If read.Name = "ord:foreignCurrency" Then
                                 ForeignCurrency = True
                             End If
-                            If read.Name = "ord:homeCurrency" Then
-                            End If
                             If read.Name = "ord:date" Then
-                                Date1 = True
+                                OrderDate = True
                             End If
                             If read.Name = "ord:dateTo" Then
-                                Date2 = True
+                                DateTo = True
                             End If
                             If read.Name = "ord:isExecuted" Then
                                 IsExecuted = True
@@ -343,13 +337,13 @@ Public Class LoadObj
                                 Quantity = True
                             End If
                             If read.Name = "typ:priceSum" Then
-                                PriceSum2 = True
+                                ItemPriceSum = True
                             End If
                             If read.Name = "typ:stockItem" Then
-                                Stockitem = True
+                                StockItem = True
                             End If
-                            If read.Name = "typ:id" And Stockitem Then
-                                Id2 = True
+                            If read.Name = "typ:id" And StockItem Then
+                                StockItemId = True
                             End If
                         ElseIf (read.NodeType = XmlNodeType.EndElement) And read.Name = "lst:order" Then
                             ' No foreign currency ids were read, so the order is in home currency.
@@ -372,7 +366,7 @@ Public Class LoadObj
 
                             ' The column order must match the grid columns. The empty string fills
                             ' the column before the MOSS values.
-                            txt_pohl.GVData.Rows.Add(id_obj, num_req, cislo_obj, datum_p, datum_d, id_firmy, nazev_firmy, proved, zal_f, mena, fak_a_dod, "", moss_ids, moss_evid, trv_dok)
+                            Hlavni.GVData.Rows.Add(id_obj, num_req, cislo_obj, datum_p, datum_d, id_firmy, nazev_firmy, proved, zal_f, mena, fak_a_dod, "", moss_ids, moss_evid, trv_dok)
 
                             id_obj = ""
                             num_req = ""
@@ -444,18 +438,18 @@ Public Class LoadObj
 
                             ' Only the first typ:priceSum inside an item is kept. Any later
                             ' priceSum in the same item is ignored.
-                            If OrderItem And PriceSum2 And pol_cen_celk = "" Then
+                            If OrderItem And ItemPriceSum And pol_cen_celk = "" Then
                                 pol_cen_celk = read.Value
                             End If
 
-                            If Stockitem And Id2 Then pol_id_zas = read.Value
+                            If StockItem And StockItemId Then pol_id_zas = read.Value
 
 
                             ' The first ten characters are read as yyyy-MM-dd and rewritten as
                             ' dd.MM.yyyy. A value shorter than ten characters throws
                             ' ArgumentOutOfRangeException.
-                            If Date1 Then datum_p = read.Value.ToString().Substring(8, 2) & "." & read.Value.ToString().Substring(5, 2) & "." & read.Value.ToString().Substring(0, 4)
-                            If Date2 Then datum_d = read.Value.ToString().Substring(8, 2) & "." & read.Value.ToString().Substring(5, 2) & "." & read.Value.ToString().Substring(0, 4)
+                            If OrderDate Then datum_p = read.Value.Substring(8, 2) & "." & read.Value.Substring(5, 2) & "." & read.Value.Substring(0, 4)
+                            If DateTo Then datum_d = read.Value.Substring(8, 2) & "." & read.Value.Substring(5, 2) & "." & read.Value.Substring(0, 4)
                             If DataCompanyId Then id_firmy = read.Value
                             If DataCompany Then nazev_firmy = read.Value
                             If IsExecuted Then
@@ -547,13 +541,11 @@ Public Class LoadObj
                             If read.Name = "ord:foreignCurrency" Then
                                 ForeignCurrency = False
                             End If
-                            If read.Name = "ord:homeCurrency" Then
-                            End If
                             If read.Name = "ord:date" Then
-                                Date1 = False
+                                OrderDate = False
                             End If
                             If read.Name = "ord:dateTo" Then
-                                Date2 = False
+                                DateTo = False
                             End If
                             If read.Name = "ord:isExecuted" Then
                                 IsExecuted = False
@@ -565,20 +557,18 @@ Public Class LoadObj
                                 Quantity = False
                             End If
                             If read.Name = "typ:priceSum" Then
-                                PriceSum2 = False
+                                ItemPriceSum = False
                             End If
                             If read.Name = "typ:stockItem" Then
-                                Stockitem = False
+                                StockItem = False
                             End If
-                            If read.Name = "typ:id" And Stockitem Then
-                                Id2 = False
+                            If read.Name = "typ:id" And StockItem Then
+                                StockItemId = False
                             End If
                         End If
 
                     End While
                 End Using
-                ' Only drops the local reference. The main form itself stays open.
-                txt_pohl = Nothing
             End Using
         End If
 

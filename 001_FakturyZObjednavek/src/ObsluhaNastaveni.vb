@@ -12,9 +12,9 @@ Public Class ObsluhaNastaveni
     Public Sub NactiNast()
         Try
             With Hlavni
-                Dim LoadNast = New PJK.ZpracNast
-                .PoleNast = LoadNast.LoadNast("nastav.txt")
-                .PoleIni = LoadNast.LoadIni(False)
+                Dim zpracNast = New PJK.ZpracNast
+                .PoleNast = zpracNast.LoadNast("nastav.txt")
+                .PoleIni = zpracNast.LoadIni(False)
                 .PathPohoda = .PoleNast(0)
                 .ServerName = .PoleNast(1)
                 .Database = .PoleNast(2)
@@ -42,8 +42,8 @@ Public Class ObsluhaNastaveni
                 Using reader As StreamReader = New StreamReader("nastav.csv")
                     Dim prom As String = reader.ReadLine
                     If prom <> "" Then
-                        Dim poleHod As Object = prom.Split(";")
-                        Dim count As Integer = prom.Split(";").Count
+                        Dim poleHod As String() = prom.Split(";")
+                        Dim count As Integer = poleHod.Length
                         ' Each count check lets a line written with fewer fields still load.
                         ' Controls with no stored value keep their current state.
                         If (count > 0) And IsDate(poleHod(0)) = True Then
@@ -242,8 +242,7 @@ Public Class ObsluhaNastaveni
                                         dat = dtW.DejDatum(dat, format)
                                         Dim vyrizene As String = zalnoviaFile.Dej_pole(poleString, 2)
                                         If Not cis.Equals(String.Empty) Then
-                                            Dim r As New Hlavni.RowObj(cis, dat, vyrizene)
-                                            list.Add(r)
+                                            list.Add(New Hlavni.RowObj(cis, dat, vyrizene))
                                         End If
                                     End If
                                 End While
