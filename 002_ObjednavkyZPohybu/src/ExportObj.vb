@@ -42,7 +42,6 @@ Public Class ExportObj
     ''' </summary>
     Private Function JeMnozstvi(p2d As Object, pocrad As Integer, dod As String) As Boolean
         Dim b As Boolean = False
-        Dim frm As Hlavni = Hlavni
         For i = 0 To pocrad
             If p2d(5, i) = dod And p2d(3, i) > 0 Then
                 b = True
@@ -51,16 +50,15 @@ Public Class ExportObj
         Return b
     End Function
     ''' <summary>
-    ''' Runs on the worker thread. The argument indexes must match the array built in OdesliObj;
-    ''' index 3 carries the database name.
+    ''' Runs on the worker thread. The argument indexes must match the array built in OdesliObj.
     ''' </summary>
     Private Sub BGW1_DoWork(sender As Object, e As DoWorkEventArgs) Handles BGW1.DoWork
         Dim setts As New XmlWriterSettings
         setts.Indent = True
         Dim pole2d As Object = e.Argument(0)
         Dim pathpoh As String = e.Argument(1)
-        Dim icisdod As String = e.Argument(2)
-        Dim strFile As String = e.Argument(3)
+        Dim icZak As String = e.Argument(2)
+        Dim databaze As String = e.Argument(3)
         Dim uziv As String = e.Argument(4)
         Dim pass As String = e.Argument(5)
         Dim pocRad As Integer = e.Argument(6)
@@ -85,10 +83,10 @@ Public Class ExportObj
                 writer.WriteAttributeString("xmlns", "typ", Nothing, "http://www.stormware.cz/schema/version_2/type.xsd")
                 writer.WriteAttributeString("xmlns", "dat", Nothing, "http://www.stormware.cz/schema/version_2/data.xsd")
                 writer.WriteAttributeString("id", "Imp_Obj")
-                writer.WriteAttributeString("ico", icisdod)
-                writer.WriteAttributeString("application", Application.ProductName.ToString)
+                writer.WriteAttributeString("ico", icZak)
+                writer.WriteAttributeString("application", Application.ProductName)
                 writer.WriteAttributeString("version", "2.0")
-                writer.WriteAttributeString("note", Application.ProductName.ToString)
+                writer.WriteAttributeString("note", Application.ProductName)
                 ' Holds the supplier numbers already written. The first ReDim, at iP 0, keeps the
                 ' size at one and fills the initial slot.
                 Dim pddod(0) As String
@@ -182,7 +180,7 @@ Public Class ExportObj
                 writer.Close()
             End Using
             ' The Using block has closed the file before Pohoda is called on it.
-            kontrXml.DejIni(orderCode, strFile)
+            kontrXml.DejIni(orderCode, databaze)
             ' An empty string means success. RunWorkerCompleted treats any other text as an error.
             e.Result = kontrXml.VolejPohodu(orderCode, pathpoh, uziv, pass, False)
         Catch ex As Exception

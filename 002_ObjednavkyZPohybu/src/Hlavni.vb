@@ -76,9 +76,7 @@ Public Class Hlavni
 
         'GridView
         With GVData
-            ' Each Add must stay in step with the index assigned after it. The supplier filter
-            ' calls pass the literal 5, which equals Dod, so reordering columns means changing
-            ' those calls too.
+            ' Each Add must stay in step with the index assigned after it.
             .Columns.Add("kodZas", "Kód zásoby")
             .Columns(0).Width = 150
             .Columns(0).ReadOnly = True
@@ -122,8 +120,8 @@ Public Class Hlavni
         End With
 
         'papiry
-        Dim zacatek As New Help
-        zacatek.Napoveda()
+        Dim objHelp As New Help
+        objHelp.Napoveda()
 
         'adresy a sklady
         p2dAdresa = NactiAdrSkl.NactiAdresy(IcZak)
@@ -148,8 +146,8 @@ Public Class Hlavni
     Private Sub Konec_nastaveni() Handles Nastaveni.CloseForm
         ' Settings are read again after the settings form closes, so changes take effect without a
         ' restart.
-        Dim konec As New ObsluhaNastaveni
-        konec.NactiNast()
+        Dim ObsNast As New ObsluhaNastaveni
+        ObsNast.NactiNast()
     End Sub
 
     ''' <summary> Button Nastavení
@@ -163,7 +161,7 @@ Public Class Hlavni
 
     ''' <summary> Button Konec
     ''' </summary>
-    Private Sub BOk_Click(sender As Object, e As EventArgs) Handles BKonec.Click
+    Private Sub BKonec_Click(sender As Object, e As EventArgs) Handles BKonec.Click
         Me.Close()
     End Sub
 
@@ -326,7 +324,7 @@ Public Class Hlavni
     ''' </summary>
     Private Sub CHLBDod_SelectedValueChanged(sender As Object, e As EventArgs)
         Dim lv As New LVWork
-        GVData = lv.LVVyber(GVData, 5, CHLBDod)
+        GVData = lv.LVVyber(GVData, Dod, CHLBDod)
     End Sub
 
     ''' <summary> Výběr dodavatele 2
@@ -335,7 +333,7 @@ Public Class Hlavni
         ' Filters only while "Jen vybraní" is checked.
         If ChbOnly.Checked Then
             Dim lv As New LVWork
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         End If
     End Sub
 
@@ -350,7 +348,7 @@ Public Class Hlavni
                 CHLBDod.SetItemChecked(i, True)
             Next
 
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
             Return
         End If
 
@@ -358,7 +356,7 @@ Public Class Hlavni
             CHLBDod.SetItemChecked(i, False)
         Next
 
-        lv.LVVyber(GVData, 5, CHLBDod)
+        lv.LVVyber(GVData, Dod, CHLBDod)
     End Sub
 
     ''' <summary> Zaškrtnout všechny dodavatele 2
@@ -370,7 +368,7 @@ Public Class Hlavni
                 CHLBDod.SetItemChecked(i, True)
             Next
 
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
             Return
         End If
 
@@ -378,7 +376,7 @@ Public Class Hlavni
             CHLBDod.SetItemChecked(i, False)
         Next
 
-        lv.LVVyber(GVData, 5, CHLBDod)
+        lv.LVVyber(GVData, Dod, CHLBDod)
     End Sub
 
     ''' <summary> Reset výběru dodavatele 
@@ -387,7 +385,7 @@ Public Class Hlavni
         Dim lv As New LVWork
         ' Unchecking restores the full list through LVLoad.
         If ChbOnly.Checked Then
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         Else
             lv.LVLoad(GVData)
         End If
@@ -398,7 +396,7 @@ Public Class Hlavni
     Private Sub ChbOnly_MouseClick(sender As Object, e As MouseEventArgs) Handles ChbOnly.MouseClick
         Dim lv As New LVWork
         If ChbOnly.Checked Then
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         Else
             lv.LVLoad(GVData)
         End If
@@ -470,8 +468,8 @@ Public Class Hlavni
     Private Sub DejAdrSkl(p2dAdr As Object, p2dSkl As Object)
         ' Late-bound, so p2dSkl must be a two-dimensional array. The second dimension indexes
         ' warehouses, and element (1, i) is the text added. Empty entries are skipped.
-        If p2dSkl.getlength(1) > 0 Then
-            For i As Object = 0 To p2dSkl.getlength(1) - 1
+        If p2dSkl.GetLength(1) > 0 Then
+            For i As Integer = 0 To p2dSkl.GetLength(1) - 1
                 If p2dSkl(1, i) <> "" Then
                     CBSklad.Items.Add(p2dSkl(1, i))
                 End If

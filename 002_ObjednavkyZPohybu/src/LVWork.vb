@@ -35,10 +35,10 @@ Public Class LVWork
         If IO.File.Exists(lv.Name & ".txt") = True Then
             Using sram = New StreamReader(lv.Name & ".txt")
                 lv.Rows.Clear()
-                Dim line As Object = ""
+                Dim line As String()
                 With Hlavni
                     Do Until sram.EndOfStream
-                        line = sram.ReadLine.ToString.Split(";")
+                        line = sram.ReadLine.Split(";")
                         lv.Rows.Add(line(0), line(1), line(2), line(3), line(4), line(5), line(6))
                     Loop
 
@@ -57,11 +57,11 @@ Public Class LVWork
         If IO.File.Exists(lv.Name & ".txt") = True And Hlavni.ChbOnly.Checked = True Then
             Using sram = New StreamReader(lv.Name & ".txt")
                 lv.Rows.Clear()
-                Dim line As Object = ""
+                Dim line As String()
                 With Hlavni
 
                     Do Until sram.EndOfStream
-                        line = sram.ReadLine.ToString.Split(";")
+                        line = sram.ReadLine.Split(";")
                         ' With nothing checked the array is empty, so no line matches and the grid
                         ' ends up empty.
                         Dim chk(ChLB.CheckedItems.Count - 1) As String
@@ -88,11 +88,11 @@ Public Class LVWork
     Public Sub LVVyber(ByRef lv As DataGridView, col As Integer, txt As String)
         Using sram = New StreamReader(lv.Name & ".txt")
             lv.Rows.Clear()
-            Dim line As Object = ""
+            Dim line As String()
             With Hlavni
 
                 Do Until sram.EndOfStream
-                    line = sram.ReadLine.ToString.Split(";")
+                    line = sram.ReadLine.Split(";")
                     If line(col - 1) <> txt Then
                         lv.Rows.Add(line(0), line(1), line(2), line(3), line(4), line(5), line(6))
                     End If
@@ -118,10 +118,10 @@ Public Class LVWork
         Dim rad As Integer = 0
         Dim ok As Boolean
         Using sram = New StreamReader(lv.Name & ".txt")
-            Dim line As Object = ""
+            Dim line As String()
 
             Do Until sram.EndOfStream
-                line = sram.ReadLine.ToString.Split(";")
+                line = sram.ReadLine.Split(";")
                 ReDim Preserve pole(maxco, rad)
                 For col2 As Integer = 0 To maxco
                     pole(col2, rad) = line(col2)
@@ -139,7 +139,7 @@ Public Class LVWork
 
             For col2 As Integer = 0 To maxco
                 ' A file row matches when every column except col equals the current grid row.
-                ' Every matching row, duplicates included, gets column 3 from the current row.
+                ' Every matching row, duplicates included, gets column col from the current row.
                 If pole(col2, rad2) <> lv.Rows.Item(lv.CurrentRow.Index).Cells(col2).Value And col2 <> col Then
                     ok = False
                     ' Setting the loop variable to its end value ends the column loop after this
@@ -148,7 +148,7 @@ Public Class LVWork
                 End If
             Next
             If ok = True Then
-                pole(3, rad2) = lv.Rows.Item(lv.CurrentRow.Index).Cells(3).Value
+                pole(col, rad2) = lv.Rows.Item(lv.CurrentRow.Index).Cells(col).Value
             End If
             ok = True
         Next

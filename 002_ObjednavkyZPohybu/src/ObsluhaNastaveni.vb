@@ -44,21 +44,19 @@ Public Class ObsluhaNastaveni
             Using sram As New IO.StreamReader("nastav.csv")
                 Dim dataO = sram.ReadLine
                 If dataO <> "" Then
-                    Dim pole As Object = dataO.Split(";") 'načtení dat ze souboru
-                    Dim cnt As Integer = dataO.Split(";").Count
-                    Dim ten As Hlavni = Hlavni
+                    Dim pole As String() = dataO.Split(";") 'načtení dat ze souboru
+                    Dim cnt As Integer = pole.Length
                     ' The document type list must have at least four items.
-                    If cnt > 0 Then ten.ChLBDokl.SetItemChecked(0, pole(0))
-                    If cnt > 1 Then ten.ChLBDokl.SetItemChecked(1, pole(1))
-                    If cnt > 2 Then ten.ChLBDokl.SetItemChecked(2, pole(2))
-                    If cnt > 3 Then ten.ChLBDokl.SetItemChecked(3, pole(3))
-                    If cnt > 4 Then ten.CBSklad.Text = pole(4)
-                    If cnt > 5 Then ten.DTOd.Value = pole(5)
-                    If cnt > 6 Then ten.DTDo.Value = pole(6)
-                    If cnt > 7 Then ten.ChBVse.Checked = pole(7)
-                    If cnt > 8 Then ten.ChbOnly.Checked = pole(8)
-                    If cnt > 9 Then ten.ChBObjMn.Checked = pole(9)
-                    ten = Nothing
+                    If cnt > 0 Then Hlavni.ChLBDokl.SetItemChecked(0, pole(0))
+                    If cnt > 1 Then Hlavni.ChLBDokl.SetItemChecked(1, pole(1))
+                    If cnt > 2 Then Hlavni.ChLBDokl.SetItemChecked(2, pole(2))
+                    If cnt > 3 Then Hlavni.ChLBDokl.SetItemChecked(3, pole(3))
+                    If cnt > 4 Then Hlavni.CBSklad.Text = pole(4)
+                    If cnt > 5 Then Hlavni.DTOd.Value = pole(5)
+                    If cnt > 6 Then Hlavni.DTDo.Value = pole(6)
+                    If cnt > 7 Then Hlavni.ChBVse.Checked = pole(7)
+                    If cnt > 8 Then Hlavni.ChbOnly.Checked = pole(8)
+                    If cnt > 9 Then Hlavni.ChBObjMn.Checked = pole(9)
                 End If
             End Using
         End If
