@@ -581,9 +581,8 @@ Public Class LoadObj
             .VyridDo()
 
             .Enabled = True
-            Dim listObjs As New List(Of Hlavni.RowObj)
             ' Runs after every load, including automatic runs and runs with an empty grid.
-            listObjs = nast.GetListObjFromFile()
+            Dim listObjs As List(Of Hlavni.RowObj) = nast.GetListObjFromFile()
             nast.SetObjKFak(listObjs)
 
             If automat Then
