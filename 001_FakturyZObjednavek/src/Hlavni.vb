@@ -331,15 +331,15 @@ Public Class Hlavni
             ' is off.
             If ChBIntCisObj.Checked = True And GVData.Item(IntCObj, r).Value.Equals(String.Empty) Then varChybInt = True
 
-            Dim cisObjak As String
+            Dim cisloObj As String
             If ChBIntCisObj.Checked = True Then
-                cisObjak = GVData.Item(IntCObj, r).Value
+                cisloObj = GVData.Item(IntCObj, r).Value
             Else
-                cisObjak = GVData.Item(CisObj, r).Value
+                cisloObj = GVData.Item(CisObj, r).Value
             End If
 
 
-            If expFak.IsNotSestavaRegEuAndMoss(listObj, listSestav, cisObjak, GVData.Item(MOSS, r).Value, GVData.Item(MOSSDukazP, r).Value) Then varChybMoss = True
+            If expFak.IsNotSestavaRegEuAndMoss(listObj, listSestav, cisloObj, GVData.Item(MOSS, r).Value, GVData.Item(MOSSDukazP, r).Value) Then varChybMoss = True
 
         Next
 
