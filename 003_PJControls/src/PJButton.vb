@@ -172,8 +172,8 @@ Public Class PJButton
             Dim br1 As New Point(GetX(Me.Location.X), GetY(Me.Location.Y))
             Dim br2 As New Point(GetX(Me.Location.X) + GetWidth(Me.Width), GetY(Me.Location.Y) + GetHeight(Me.Height))
             'Kresleni stinu'
-            Using br = GetGradientBrush(br1, br2)
-                g.FillPath(br, GetGPShadow())
+            Using br = GetGradientBrush(br1, br2), gp = GetGPShadow()
+                g.FillPath(br, gp)
             End Using
         End Using
     End Sub
